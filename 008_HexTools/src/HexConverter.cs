@@ -92,7 +92,7 @@ namespace HexTools
             byte[] bytes = new byte[2];
             bytes[0] = Convert.ToByte((byte)(value) & (0xff));
             bytes[1] = Convert.ToByte(((byte)(value >> 8) & (0xff)));
-            return (Convert.ToInt16((bytes[0] << 8) + bytes[1]));
+            return (short)((bytes[0] << 8) + bytes[1]);
         }
         public static int BytesToInt32Reversed(byte[] bytes)
         {
