@@ -136,12 +136,14 @@ namespace TagInterfaceV2
         }
 
         /// <summary>
-        /// Writes the size and four zeros, matching the five ints Load's header reads.
+        /// Writes the size and four zeros, matching the five ints Load's header reads. The third
+        /// int is the placeholder that Save fills with the bytes' offset, as in a Block header.
         /// </summary>
         internal override void SaveReflexive(EndianWriter output)
         {
             output.Write(size);
             output.Write(0);
+            reflexiveOffset = output.Position;
             output.Write(0);
             output.Write(0);
             output.Write(0);

@@ -8,7 +8,7 @@ namespace TagInterfaceV2
     /// Reads primitives from a file and swaps bytes when State is big-endian. State can be changed
     /// between reads, so one file can mix byte orders.
     /// </summary>
-    public sealed class EndianReader
+    public sealed class EndianReader : IDisposable
     {
         EndianState state;
         object owner;
@@ -66,6 +66,7 @@ namespace TagInterfaceV2
             // Closing resets the byte order to little-endian.
             state = EndianState.Little;
         }
+        public void Dispose() { Close(); }
         public bool ReadBool() { return (file.ReadBoolean()); }
         public sbyte ReadSByte() { return (file.ReadSByte()); }
         public byte ReadByte() { return (file.ReadByte()); }
@@ -148,12 +149,13 @@ namespace TagInterfaceV2
         }
         public string ReadUnicodeString(int length)
         {
+            // Reads exactly length units, as WriteUnicodeString writes them, and drops the zero
+            // padding.
             StringBuilder sb = new StringBuilder();
-            ushort c = file.ReadUInt16();
             while (length-- > 0)
             {
-                sb.Append((char)c);
-                c = file.ReadUInt16();
+                ushort c = file.ReadUInt16();
+                if (c != 0) sb.Append((char)c);
             }
             return (sb.ToString());
         }

@@ -7,7 +7,7 @@ namespace TagInterfaceV2
     /// Writes primitives and swaps bytes when State is big-endian. The byte order is fixed at
     /// construction, and Close resets it to little-endian.
     /// </summary>
-    public sealed class EndianWriter
+    public sealed class EndianWriter : IDisposable
     {
         EndianState state;
         object owner;
@@ -84,6 +84,7 @@ namespace TagInterfaceV2
             }
             state = EndianState.Little;
         }
+        public void Dispose() { Close(); }
         /// <summary>
         /// Every write flushes immediately, so the data reaches the file even if Close is never
         /// called.

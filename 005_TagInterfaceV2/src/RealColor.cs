@@ -68,7 +68,7 @@ namespace TagInterfaceV2
 		/// </summary>
 		public Color ToColor()
 		{
-			if (Type == FieldType.ARGB_Color)
+			if (Type == FieldType.Real_ARGB_Color)
 				return new Color((byte)((A != 0) ? A * 255 : 0), (byte)((R != 0) ? R * 255 : 0), (byte)((G != 0) ? G * 255 : 0), (byte)((B != 0) ? B * 255 : 0));
 			return new Color((byte)((R != 0) ? R * 255 : 0), (byte)((G != 0) ? G * 255 : 0), (byte)((B != 0) ? B * 255 : 0));
 		}

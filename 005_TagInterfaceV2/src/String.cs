@@ -20,7 +20,7 @@ namespace TagInterfaceV2
         /// <summary>
         /// Value starts empty, so ToString and the indexer work before anything is loaded.
         /// </summary>
-        public String() : this(StringType.ASCII) {}
+        public String() : this(StringType.Normal) {}
         public string Value = string.Empty;
 
         public String(StringType _type) : base()
@@ -76,7 +76,7 @@ namespace TagInterfaceV2
         {
             switch (Type)
             {
-                case StringType.ASCII:
+                case StringType.Normal:
                     Value = input.ReadString();
                     break;
                 case StringType.Unicode:
@@ -92,8 +92,8 @@ namespace TagInterfaceV2
         {
             switch (Type)
             {
-                case StringType.ASCII:
-                    // ASCII and CString use the same writer call and differ only in the bool flag.
+                case StringType.Normal:
+                    // Normal and CString use the same writer call and differ only in the bool flag.
                     output.Write(Value, false);
                     break;
                 case StringType.Unicode:

@@ -131,7 +131,7 @@ namespace TagInterfaceV2
         internal override void SaveReflexive(EndianWriter ew)
         {
             ew.WriteTag(GroupTag);
-            relativeOffset = ew.Position;
+            reflexiveOffset = ew.Position;
             ew.Write(0); // Placeholder for later writing
             ew.Write(Value.Length);
             ew.Write(-1);
