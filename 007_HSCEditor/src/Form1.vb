@@ -137,7 +137,7 @@ Partial Public Class Form1
             ToolStripStatusLabel1.Text = "File saved."
         Else 'The file hasn't been saved before, we must inquire where... 
             ' The first save asks for a path, and later saves reuse it through the branch above.
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
             Try
                 FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output)
                 PrintLine(1, TextBox1.Text)
@@ -306,18 +306,18 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CheckpointsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckpointsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckpointsToolStripMenuItem.Click
         ' The snippet always goes at the end of the document, after a blank line, wherever the
         ' caret is. Reassigning Text drops fonts and colours set through the Font and Colour
         ' items.
         TextBox1.Text &= vbNewLine & vbNewLine & "(game_save)"
     End Sub
 
-    Private Sub AIAllegianceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AIAllegianceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AIAllegianceToolStripMenuItem.Click
         Dialog21.Show()
     End Sub
 
-    Private Sub NavpointsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NavpointsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NavpointsToolStripMenuItem.Click
         Dialog22.Show()
     End Sub
 
@@ -325,7 +325,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub MainToolStripMenuItem_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MainToolStripMenuItem_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainToolStripMenuItem.CheckStateChanged
         ' The toolbar's visibility follows the menu item's check state, so toggling the check is
         ' enough to show or hide it.
         If MainToolStripMenuItem.CheckState = CheckState.Unchecked Then
@@ -335,7 +335,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub TemplateToolbarToolStripMenuItem_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TemplateToolbarToolStripMenuItem_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TemplateToolbarToolStripMenuItem.CheckStateChanged
         ' The separator is hidden and shown together with the two template buttons so no stray
         ' divider is left on its own.
         If TemplateToolbarToolStripMenuItem.CheckState = CheckState.Unchecked Then
@@ -349,15 +349,15 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ToolStripButton2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         Dialog23.Show()
     End Sub
 
-    Private Sub ToolStripButton3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         Dialog17.Show()
     End Sub
 
-    Private Sub SaveOpacitySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveOpacitySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveOpacitySettingsToolStripMenuItem.Click
         ' Opacity is a Double and the setting is stored as Single, so the value is narrowed here.
         My.Settings.Opacity_settings = CSng(Opacity)
     End Sub
