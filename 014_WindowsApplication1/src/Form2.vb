@@ -63,33 +63,41 @@ Public Class Form2
 
     Private Sub ProgramFilesx86ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramFilesx86ToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\(x64).txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\(x64).txt"
     End Sub
 
     Private Sub ProgramFilesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramFilesToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\(x86).txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\(x86).txt"
     End Sub
 
     Private Sub StructureToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StructureToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\Structure.txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\Structure.txt"
     End Sub
 
     Private Sub BitmapsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BitmapsToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\Bitmaps.txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\Bitmaps.txt"
     End Sub
 
     Private Sub LightmapsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LightmapsToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\Lightmaps.txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\Lightmaps.txt"
     End Sub
 
     Private Sub BuildMapToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuildMapToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\build.txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\build.txt"
     End Sub
 
     Private Sub SapienToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SapienToolStripMenuItem1.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\Guerilla.txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\Guerilla.txt"
     End Sub
 
     Private Sub SapienToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SapienToolStripMenuItem.Click
         RichTextBox1.LoadFile("c:\Program Files\DalsaVel\Halo_Tool\scripts\help\sapien.txt", RichTextBoxStreamType.PlainText)
+        Me.Name = "help\sapien.txt"
     End Sub
 End Class
