@@ -21,6 +21,7 @@ Partial Public Class StructDraw
         Dim CurrentData As Data
         Dim Writer As XmlTextWriter
 
+        If MainStruct Is Nothing Then Exit Sub
         ' With SaveOnly set and a file already open, the stored Me.Filename is used instead of the
         ' Filename argument.
         If SaveOnly And FileOpen Then

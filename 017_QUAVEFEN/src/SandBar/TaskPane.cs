@@ -536,7 +536,7 @@ namespace QUAVEFEN.SandBar
 		Font IPopupMenuHost.Font { get { return Font; }}
 		TopLevelMenuItemBase.MenuAnimation IPopupMenuHost.MenuAnimation { get { return TopLevelMenuItemBase.MenuAnimation.System; }}
 		ImageList IPopupMenuHost.MenuImageList { get { return null; }}
-		ToolBar IPopupMenuHost.ToolBar { get { return null; }}
+		TD.SandBar.ToolBar IPopupMenuHost.ToolBar { get { return null; }}
 		IMenuRenderer IPopupMenuHost.Renderer { get { return this; }}
 		ToolBarLayout IPopupMenuHost.Flow { get { return ToolBarLayout.HorizontalWithText; }}
 		StringFormat IMenuRenderer.MenuTextStringFormat { get { return WorkingRenderer.MenuTextStringFormat; }}
