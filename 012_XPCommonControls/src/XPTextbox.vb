@@ -113,10 +113,11 @@ Imports HTCLib
 
             Case Win32.WindowMessages.WM_NCPAINT
 
-                ' Without scrollbars, WM_NCPAINT is not passed on, so the system frame is never
-                ' drawn. The frame then comes only from the WM_PAINT branch.
+                ' WM_NCPAINT is always passed on: a box that did not finish it is not repainted
+                ' after it is hidden and shown again. Without scrollbars the frame then comes only
+                ' from the WM_PAINT branch.
+                MyBase.WndProc(m)
                 If Me.ScrollBars <> ScrollBars.None Then
-                    MyBase.WndProc(m)
                     ' A 2 px pen in the background color, or Control when disabled, paints over
                     ' the system border between the outer frame and the text.
                     Dim newPen As New Pen(CType(IIf(Enabled, BackColor, SystemColors.Control), Color), 2)

@@ -18,7 +18,7 @@ namespace TD.SandBar
 		static readonly IToolBarRenderer DefaultRenderer = new Office2003Renderer();
 		readonly ToolTip toolTip = new ToolTip();
 		OfficeRendererBase working;
-		int hot = -1, pressed = -1;
+		int hot = -1, pressed = -1, opened = -1;
 		bool shown = true;
 
 		public ToolBar()
@@ -162,7 +162,7 @@ namespace TD.SandBar
 					using (Pen pen = new Pen(renderer.ShadowColor))
 						if (Vertical) graphics.DrawLine(pen, b.X + 2, b.Y - 4, b.Right - 2, b.Y - 4);
 						else graphics.DrawLine(pen, b.X - 4, b.Y + 2, b.X - 4, b.Bottom - 2);
-				DrawItemState state = !item.Enabled ? DrawItemState.Disabled : i == pressed ? DrawItemState.Selected : i == hot ? DrawItemState.HotLight : item.Checked ? DrawItemState.Checked : DrawItemState.None;
+				DrawItemState state = !item.Enabled ? DrawItemState.Disabled : i == pressed || i == opened ? DrawItemState.Selected : i == hot ? DrawItemState.HotLight : item.Checked ? DrawItemState.Checked : DrawItemState.None;
 				renderer.DrawButtonHighlight(graphics, new Rectangle(b.X, b.Y, b.Width - 1, b.Height - 1), state, false);
 				int x = b.X + 3;
 				if (item.Image != null || item.Icon != null)
@@ -198,23 +198,27 @@ namespace TD.SandBar
 			base.OnMouseLeave(e);
 		}
 
+		/// <summary>A menu item opens its menu; a drop-down button opens it from its arrow and is a
+		/// button elsewhere.</summary>
 		protected override void OnMouseDown(MouseEventArgs e)
 		{
 			int i = HitTest(e.Location);
 			if (e.Button == MouseButtons.Left && i >= 0 && Items[i].Enabled)
 			{
-				pressed = i;
-				Invalidate();
+				Size total;
+				Rectangle b = ItemBounds(ItemsOrigin, out total)[i];
 				MenuItemBase menu = Items[i] as MenuItemBase;
-				if (menu != null)
+				if (menu != null && (!(menu is DropDownMenuItem) || e.X >= b.Right - 10))
 				{
-					Update();
-					Size total;
-					Rectangle b = ItemBounds(ItemsOrigin, out total)[i];
-					menu.ShowMenu(this, null, Vertical ? new Point(b.Right, b.Top) : new Point(b.Left, b.Bottom));
-					pressed = -1;
+					opened = i;
 					Invalidate();
+					Update();
+					menu.ShowMenu(this, null, Vertical ? new Point(b.Right, b.Top) : new Point(b.Left, b.Bottom));
+					opened = -1;
 				}
+				else
+					pressed = i;
+				Invalidate();
 			}
 			base.OnMouseDown(e);
 		}
