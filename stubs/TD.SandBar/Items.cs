@@ -127,11 +127,10 @@ namespace TD.SandBar
 					}
 				}
 				if (strip.Items.Count == 0) return null;
-				if (host != null && host.RightToLeft) point.X -= strip.GetPreferredSize(Size.Empty).Width;
 				// The menu takes the mouse from whichever control holds it (say, after a click there).
 				control.Capture = true;
 				control.Capture = false;
-				strip.Show(control, point);
+				strip.Show(control, point, host != null && host.RightToLeft ? ToolStripDropDownDirection.BelowLeft : ToolStripDropDownDirection.BelowRight);
 				while (strip.Visible)
 				{
 					Application.DoEvents();
