@@ -100,7 +100,7 @@ Public Class ScriptEditor
                 ' Strips ".xml" and the folder, e.g. "C:\App\Scripts\Weapon.xml" gives "Weapon",
                 ' shown as "weapon"; LastIndexOf still fits because only the tail was cut.
                 Dim scriptDisplay As String = scriptFile.Remove(scriptFile.Length - 4, 4)
-                scriptDisplay = scriptDisplay.Remove(0, scriptFile.LastIndexOf("\") + 1)
+                scriptDisplay = scriptDisplay.Remove(0, scriptFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 ListBox1.Items.Add(LCase(scriptDisplay))
 
             End If
