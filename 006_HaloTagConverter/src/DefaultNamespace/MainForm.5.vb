@@ -310,7 +310,7 @@ Namespace DefaultNamespace
 				For Each childNode In parentNode.Nodes
 					' Nodes match by text. Str puts a leading space before non-negative numbers,
 					' so 5 becomes " 5". The loop does not stop, so the last match stays selected.
-					If MapArray(CurrentFileIndex).LocateByID(CInt(childNode.Value)) = Str(intID) Then
+					If MapArray(CurrentFileIndex).LocateByID(CInt(childNode.NodeValue)) = Str(intID) Then
 						parentNode.Expand()
 						treeView1(CurrentFileIndex).SelectedNode = childNode
 					End If
@@ -347,7 +347,7 @@ Namespace DefaultNamespace
 				temp = treeView1(CurrentFileIndex).SelectedNode
 				tempval = 0
 				If Not temp Is Nothing Then
-					tempval = Val(temp.Value)
+					tempval = Val(temp.NodeValue)
 				End If
 
 				PopulateNodes(treeView1(CurrentFileIndex).GetTreeView())
