@@ -64,11 +64,10 @@ Partial Public Class StructDraw
             Code.Tag = 0
 
 
-            ' The converter reads a Struct's attributes by position: offset first, then size.
             .WriteStartElement("Struct")
             .WriteAttributeString("Offset", Code.Offset.ToString)
-            .WriteAttributeString("Size", Code.Size.ToString)
             .WriteAttributeString("Name", "Main")
+            .WriteAttributeString("Size", Code.Size.ToString)
 
             ' An empty Main still gets its Struct element, which is closed at EndLoop.
             If Code.Children.Count = 0 Then GoTo EndLoop
@@ -83,8 +82,8 @@ NextChild:
                         Code = CurrentData
                         .WriteStartElement("Struct")
                         .WriteAttributeString("Offset", Code.Offset.ToString)
-                        .WriteAttributeString("Size", Code.Size.ToString)
                         .WriteAttributeString("Name", Code.Name)
+                        .WriteAttributeString("Size", Code.Size.ToString)
                         If Code.Children.Count > 0 Then
                             ' -1 plus the increment below gives 0, so the next pass writes this
                             ' struct's first child while its element stays open.

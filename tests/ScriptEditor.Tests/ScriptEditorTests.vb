@@ -117,8 +117,7 @@ Public Class ScriptEditorTests
         editor.Close()
         Dim main As XElement = XElement.Load(Path.Combine(Folder, "snd!.xml")).Element("Struct")
         Assert.Equal({"IntSwap", "TagRef"}, main.Elements().Select(Function(c) c.Name.LocalName))
-        ' The converter takes a Struct's second attribute as its size.
-        Assert.Equal("164", main.Attributes().ElementAt(1).Value)
+        Assert.Equal("164", main.Attribute("Size").Value)
     End Sub
 
     <Fact>

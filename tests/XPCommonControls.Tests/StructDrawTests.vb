@@ -38,7 +38,7 @@ Public Class StructDrawTests
             <Tag Name="bitm" RevisionNumber="7">
                 <AlternativeScript Name="bitm2" Title="Other" Description="Another layout"/>
                 <ToolType Name="String"/>
-                <Struct Offset="0" Size="108" Name="Main">
+                <Struct Offset="0" Name="Main" Size="108">
                     <IntSwap Offset="0"/>
                     <ShortSwap Offset="4"/>
                     <IntSwapRange Start="8" End="16"/>
@@ -53,9 +53,9 @@ Public Class StructDrawTests
                     <RawData Type="Generic" Offset="52"/>
                     <ReplaceInt Offset="56" ReplaceValue="1" NewValue="2"/>
                     <ReplaceShort Offset="60" ReplaceValue="3" NewValue="4"/>
-                    <Struct Offset="64" Size="20" Name="Sequences">
+                    <Struct Offset="64" Name="Sequences" Size="20">
                         <TagRef Offset="0"/>
-                        <Struct Offset="8" Size="4" Name="Frames"><!--Empty--></Struct>
+                        <Struct Offset="8" Name="Frames" Size="4"><!--Empty--></Struct>
                     </Struct>
                 </Struct>
             </Tag>
