@@ -288,7 +288,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OwnerButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ownerButton4.Click
+    Private Sub OwnerButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ownerButton4.Click, OwnerButton3.Click
         ' Passing True keeps the text on the clipboard after the application exits.
         Clipboard.SetDataObject(textBox4.Text, True)
     End Sub
@@ -296,16 +296,16 @@ Partial Public Class MainForm
         Clipboard.SetDataObject(textBox3.Text, True)
     End Sub
 
-    Private Sub OwnerButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OwnerButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OwnerButton6.Click
         Clipboard.SetDataObject(textBox5.Text, True)
     End Sub
-    Private Sub OwnerButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OwnerButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OwnerButton7.Click
         If IsNothing(MapArray(CurrentFileIndex)) Then Exit Sub
         ' Adds the map's intMagic to the entered value. For example, "1000" with intMagic 24 gives
         ' "1024". Text that is not numeric counts as 0.
         textBox4.Text = (Val(textBox3.Text) + MapArray(CurrentFileIndex).intMagic).ToString
     End Sub
-    Private Sub OwnerButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OwnerButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OwnerButton8.Click
         If IsNothing(MapArray(CurrentFileIndex)) Then Exit Sub
         textBox4.Text = (Val(textBox3.Text) - MapArray(CurrentFileIndex).intMagic).ToString
     End Sub
