@@ -9,13 +9,8 @@ Public Class ScriptEditorTests
     ' The editor works on the Scripts folder beside the running program.
     Private ReadOnly Folder As String = Path.Combine(Application.StartupPath, "Scripts")
 
-    Public Sub New()
-        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
-        Directory.CreateDirectory(Folder)
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(Folder, True)
+        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
     End Sub
 
     ''' <summary>Answers each modal window the job opens: the tag class box gets the given class,
@@ -51,6 +46,7 @@ Public Class ScriptEditorTests
     End Class
 
     Private Sub Script(ByVal name As String, ByVal size As Integer)
+        Directory.CreateDirectory(Folder)
         Call <Tag Name=<%= name %> RevisionNumber="1">
                  <Struct Offset="0" Size=<%= size %> Name="Main"><IntSwap Offset="0"/></Struct>
              </Tag>.Save(Path.Combine(Folder, name & ".xml"))
@@ -83,6 +79,7 @@ Public Class ScriptEditorTests
 
     <Fact>
     Public Sub ListsAddsRenamesDeletesAndSavesOnClose()
+        If RanAsProgram(Me) Then Return
         Script("bitm", 108)
         Script("snd!", 164)
         Dim editor As New ScriptEditor.ScriptEditor
@@ -122,6 +119,7 @@ Public Class ScriptEditorTests
 
     <Fact>
     Public Sub AddingAClassThatHasAScriptSelectsIt()
+        If RanAsProgram(Me) Then Return
         Script("bitm", 108)
         Script("snd!", 164)
         Dim editor As New ScriptEditor.ScriptEditor

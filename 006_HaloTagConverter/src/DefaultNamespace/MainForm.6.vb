@@ -347,7 +347,7 @@ Partial Public Class MainForm
         Dim dblResult As Long
         ' Parsing as Int32 means "FFFFFFFF" comes back as -1, so the result never exceeds the
         ' Int32 range despite the Long return type.
-        dblResult = Convert.ToInt32(CStr(strHex), 16)
+        dblResult = System.Convert.ToInt32(CStr(strHex), 16)
 
         Return dblResult
     End Function

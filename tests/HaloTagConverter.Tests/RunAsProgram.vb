@@ -1,0 +1,39 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.CompilerServices
+Imports Xunit
+
+' The programs look for their Scripts folder and settings beside themselves
+' (Application.StartupPath), which under the test host is the host's folder. So each test runs
+' again in its test assembly started as a program of its own, beside the build output.
+Module RunAsProgram
+    Function Main(ByVal args() As String) As Integer
+        Dim test As Object = Activator.CreateInstance(Type.GetType(args(0)))
+        Try
+            test.GetType().GetMethod(args(1)).Invoke(test, Nothing)
+            Return 0
+        Catch ex As TargetInvocationException
+            Console.WriteLine(ex.InnerException)
+            Return 1
+        Finally
+            If TypeOf test Is IDisposable Then CType(test, IDisposable).Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Under the test host, runs the calling test in a program of its own and returns True; in that
+    ''' program returns False, so the test goes on.
+    ''' </summary>
+    Function RanAsProgram(ByVal test As Object, <CallerMemberName> Optional ByVal name As String = "") As Boolean
+        Dim self As String = test.GetType().Assembly.Location
+        If Path.GetFullPath(Application.StartupPath) = Path.GetDirectoryName(self) Then Return False
+        Dim run As New ProcessStartInfo("mono", """" & self & """ " & test.GetType().FullName & " " & name) With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using child As Process = Process.Start(run)
+            Dim output As String = child.StandardOutput.ReadToEnd()
+            child.WaitForExit()
+            Assert.True(child.ExitCode = 0, output)
+        End Using
+        Return True
+    End Function
+End Module
