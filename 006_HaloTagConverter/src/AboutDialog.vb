@@ -32,8 +32,10 @@ Public Class AboutDialog
     ''' </summary>
     Private Sub RichTextBox1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.SelectionChanged
         Dim start As Integer = 0
+        ' Selecting raises this event again (under Mono even when nothing changes), so only a
+        ' selection elsewhere is collapsed.
 
-        Me.RichTextBox1.Select(start, 0)
+        If Me.RichTextBox1.SelectionStart <> start Or Me.RichTextBox1.SelectionLength <> 0 Then Me.RichTextBox1.Select(start, 0)
     End Sub
 
     ''' <summary>

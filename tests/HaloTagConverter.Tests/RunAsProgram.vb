@@ -29,9 +29,14 @@ Module RunAsProgram
         If Path.GetFullPath(Application.StartupPath) = Path.GetDirectoryName(self) Then Return False
         Dim run As New ProcessStartInfo("mono", """" & self & """ " & test.GetType().FullName & " " & name) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
+        ' A home of its own, with the desktop folder the file dialogs open on: Mono keeps its list
+        ' of recent files there, which programs running at the same time would otherwise share.
+        Dim home As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "Desktop")).Parent.FullName
+        run.EnvironmentVariables("HOME") = home
         Using child As Process = Process.Start(run)
             Dim output As String = child.StandardOutput.ReadToEnd()
             child.WaitForExit()
+            Directory.Delete(home, True)
             Assert.True(child.ExitCode = 0, output)
         End Using
         Return True

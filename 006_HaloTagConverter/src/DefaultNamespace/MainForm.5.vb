@@ -129,6 +129,7 @@ Namespace DefaultNamespace
 					LoadMapInfoFromStream(MapArray(CurrentFileIndex).ExtractToStream(treeView1(CurrentFileIndex).MapInfoID, pBar))
 					If pBar.Text = "FAKE" Then
 						pBar.Dispose()
+						pBar = Nothing
 					End If
 					MapArray(CurrentFileIndex).UseNewName = True
 				End If
@@ -562,6 +563,7 @@ startfind:
 			ToolbarButtons(CurrentFileIndex) = Nothing
 			If Not mGUI Is Nothing Then
 				mGUI.Controls.Add(pBar)
+				pBar = Nothing
 			End If
 			mGUI = Nothing
 			' The detail panel goes back to showing only the label3 placeholder.

@@ -53,7 +53,8 @@ Partial Public Class MainForm
                         Else
                             parser = New ConversionLib.TagConversion.TagConversionScriptParser(MapArray(CurrentItem.MapIndex), pBar)
                             gp = parser.GetTagName(Application.StartupPath & "\Scripts\" & MapArray(CurrentItem.MapIndex).indexItem(CurrentItem.TagID).tagClass & ".xml")
-                            dh = Globals.DefaultTagsFolder & "\" & CurrentItem.Name & gp
+                            dh = Globals.DefaultTagsFolder & "\" & CurrentItem.Name & "." & gp
+                            Directory.CreateDirectory(Path.GetDirectoryName(dh))
                             MapArray(CurrentItem.MapIndex).ExportTag(CurrentItem.TagID, dh, "", CurrentItem.Recursive, pBar, False)
                             ts.Add(dh)
                         End If
