@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using Aether.ProjectClass;
 using Aether.Settings;
 using Aether.TagDefinitions;
-using Aether.Colors;
 
 using Tao.DevIl;
 using TagInterfaceV2;

@@ -4,7 +4,6 @@ using System.ComponentModel;
 using System.Threading;
 using System.Windows.Forms;
 
-using Aether.IOFunctions;
 using Aether.TagDefinitions;
 using TagInterfaceV2;
 
@@ -37,7 +36,7 @@ namespace Aether
                 switch (value)
                 {
                     case BspLockType.NoBsp:
-                        lightmapsBitmapLabel.Text = String.Empty;
+                        lightmapsBitmapLabel.Text = string.Empty;
                         bspMarkerList.Items.Clear();
                         PortalCount = 0;
                         FogPlaneCount = 0;

@@ -45,6 +45,8 @@ namespace Aether
                         }
                         this.PG.Enabled = true;
                         this.BG.Enabled = true;
+                        // A project without BSPs has nothing to export.
+                        exportProjectToolStripMenuItem.Enabled = exportProjectStripButton.Enabled = CurrentProject.Project.bsps.Elements.Count > 0;
                         break;
                     case LockType.NoProject:
                         foreach (WF.ToolStripItem item in fileToolStripMenuItem.DropDownItems)
@@ -406,7 +408,7 @@ namespace Aether
                 ErrorHandler.ClearErrors();
                 return;
             }
-            EndianWriter EW = new EndianWriter(saveFile, EndianState.LittleEndian, true);
+            EndianWriter EW = new EndianWriter(saveFile, EndianState.Little, true);
             // Every project file starts with a 16-byte zeroed header before the project data.
             // OpenProject rejects files shorter than 16 bytes and starts reading at offset 16, so
             // both sides must change together.
@@ -545,7 +547,7 @@ namespace Aether
             this.BG.Index = -1;
             CurrentProject.Project = null;
             CurrentProject.ProjectLocation = fileName;
-            EndianReader ER = new EndianReader(fileName, EndianState.LittleEndian);
+            EndianReader ER = new EndianReader(fileName, EndianState.Little);
             // A null FileName is taken to mean the file could not be opened. Returning here leaves
             // the form in the Working state; the dialog and recent-list callers restore it when
             // ErrorHandler reports errors.
@@ -636,7 +638,7 @@ namespace Aether
             SD.statusText = "Saving project";
             // Overwrites the file at ProjectLocation, the path given when the project was created
             // or opened.
-            EndianWriter EW = new EndianWriter(CurrentProject.ProjectLocation, EndianState.LittleEndian, true);
+            EndianWriter EW = new EndianWriter(CurrentProject.ProjectLocation, EndianState.Little, true);
             // Same 16-byte header as in NewProject; OpenProject skips exactly this many bytes.
             EW.Write(new byte[16]);
             Thread FileLoad = new Thread(new ThreadStart(delegate

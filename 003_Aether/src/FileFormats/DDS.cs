@@ -40,8 +40,7 @@ namespace Aether.FileFormats
             // 0x7C is 124, the header length after the signature. 4 + 124 gives the 128-byte
             // buffer below.
             int structSize = 0x7C;
-            // Every header gets these four flags. The switches below only add to them, except
-            // where a format masks dwFlags.
+            // Every header gets these four flags. The switches below only add to them.
             dwFlags = DDSDFlags.CAPS | DDSDFlags.HEIGHT | DDSDFlags.WIDTH | DDSDFlags.PIXELFORMAT;
             // Each dimension is cut to 16 bits before it is widened, so the header only holds
             // values from 0 to 65535.
@@ -295,7 +294,7 @@ namespace Aether.FileFormats
                     dwPFFourCC = FourCC.ARGBFP32;
                     dwPFBitCount = 0;
                     dwFlags |= DDSDFlags.PITCH;
-                    dwFlags &= DDSDFlags.LINEARSIZE;
+                    dwFlags |= DDSDFlags.LINEARSIZE;
                     dwPFRBitMask = 0x000000;
                     dwPFGBitMask = 0x000000;
                     dwPFBBitMask = 0x000000;
@@ -307,7 +306,7 @@ namespace Aether.FileFormats
                     dwPFFourCC = FourCC.RGBFP32;
                     dwPFBitCount = 0;
                     dwFlags |= DDSDFlags.PITCH;
-                    dwFlags &= DDSDFlags.LINEARSIZE;
+                    dwFlags |= DDSDFlags.LINEARSIZE;
                     dwPFRBitMask = 0x000000;
                     dwPFGBitMask = 0x000000;
                     dwPFBBitMask = 0x000000;
@@ -319,7 +318,7 @@ namespace Aether.FileFormats
                     dwPFFourCC = FourCC.RGBFP16;
                     dwPFBitCount = 0;
                     dwFlags |= DDSDFlags.PITCH;
-                    dwFlags &= DDSDFlags.LINEARSIZE;
+                    dwFlags |= DDSDFlags.LINEARSIZE;
                     dwPFRBitMask = 0x000000;
                     dwPFGBitMask = 0x000000;
                     dwPFBBitMask = 0x000000;
@@ -331,7 +330,7 @@ namespace Aether.FileFormats
                     dwPFFourCC = FourCC.None;//obsolete, don't want it
                     dwPFBitCount = 16;
                     dwFlags |= DDSDFlags.PITCH;
-                    dwFlags &= DDSDFlags.LINEARSIZE;
+                    dwFlags |= DDSDFlags.LINEARSIZE;
                     dwPFRBitMask = 0x0000FF;
                     dwPFGBitMask = 0x00FF00;
                     dwPFBBitMask = 0x000000;

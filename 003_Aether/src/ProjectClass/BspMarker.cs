@@ -1,5 +1,5 @@
     using Aether.TagDefinitions;
-    using ProjectTag;
+    using static Aether.ProjectClass.ProjectTag;
     using TagInterfaceV2;
 
     namespace Aether.ProjectClass

@@ -1,5 +1,5 @@
     using TagInterfaceV2;
-    using ProjectTag;
+    using static Aether.ProjectClass.ProjectTag;
     using Aether.TagDefinitions;
     using System.IO;
 

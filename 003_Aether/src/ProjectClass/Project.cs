@@ -70,7 +70,8 @@ namespace Aether.ProjectClass
                     // Scenario must begin with hekFolder. For example, hekFolder "C:\HEK\" and
                     // "C:\HEK\tags\levels\a.scenario" give "tags\levels\a". A path shorter than
                     // hekFolder makes Substring throw, and this line is outside the try above.
-                    scenarioTag.FieldValue = new TagInterfaceV2.TagReference(Aether.TagDefinitions.TagGroups.scnr.Tag, Scenario.Substring(hekFolder.Length).Replace(".scenario", "") ).FieldValue;
+                    // Tag paths are written with '\' whatever separator the system's paths use.
+                    scenarioTag.FieldValue = new TagInterfaceV2.TagReference(Aether.TagDefinitions.TagGroups.scnr.Tag, Scenario.Substring(hekFolder.Length).Replace(".scenario", "").Replace('/', '\\') ).FieldValue;
                     //Scenery
                     ObjectMarker objMarker = new ObjectMarker();
                     // The status string is set before each group so it names the group being read.
@@ -277,7 +278,7 @@ namespace Aether.ProjectClass
                         ErrorHandler.StoreErrors();
                     else
                     {
-                        diffuseMaps = shader.GetDiffuseRef();
+                        diffuseMaps = shader.GetAllBitmaps();
                         if (diffuseMaps != null)
                         {
                             foreach (TagReference t in diffuseMaps)

@@ -32,7 +32,7 @@ namespace Aether.ProjectClass
             // separator.
             string thisBitmPath = SettingsManager.settings.hekFolder + "tags\\" + bitm.Value + ".bitmap";
 
-            using (EndianReader reader = new EndianReader(thisBitmPath, EndianState.LittleEndian))
+            using (EndianReader reader = new EndianReader(thisBitmPath, EndianState.Little))
             {
                 // A null FileName is treated as the file not being found.
                 if (reader.FileName == null)
@@ -123,7 +123,7 @@ namespace Aether.ProjectClass
             try
             {
                 using (EndianWriter writer = new EndianWriter(
-                        thisBitmPath, EndianState.LittleEndian, true))
+                        thisBitmPath, EndianState.Little, true))
                 {
                     // The loader skips to offset 64 and checks for "bitm" at offset 36, so this
                     // header must keep that layout.

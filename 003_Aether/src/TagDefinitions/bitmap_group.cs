@@ -64,7 +64,7 @@ namespace Aether.TagDefinitions
         public Enum Type = new Enum();
         public Enum Format = new Enum();
         public Enum Usage = new Enum();
-        public Flags Flags = new Flags(FieldType.FieldWord);
+        public Flags Flags = new Flags(FieldType.Word_Flags);
         public RealFraction DetailFadeFactor = new RealFraction();
         public RealFraction SharpenAmount = new RealFraction();
         public RealFraction BumpHeight = new RealFraction();
@@ -252,8 +252,8 @@ namespace Aether.TagDefinitions
             public UShortInteger Depth = new UShortInteger();
             public Enum Type = new Enum();
             public Enum Format = new Enum();
-            public Flags Flags = new Flags(FieldType.FieldWord);
-            public Point2D RegistrationPoint = new Point2D(FieldType.FieldInt16);
+            public Flags Flags = new Flags(FieldType.Word_Flags);
+            public Point2D RegistrationPoint = new Point2D(FieldType.Short_Integer);
             public ShortInteger MipmapCount = new ShortInteger();
             public LongInteger PixelsOffset = new LongInteger();
             public Skip Skip1 = new Skip(16);
