@@ -46,7 +46,7 @@ namespace Aether.ProjectClass
             // The 64-byte header and the 648-byte body must both be there, and the group at 36
             // must read "sbsp".
             read.Position = 36;
-            if (read.Length <= 64 + 648 || new string(read.ReadTag()) != "sbsp")
+            if (read.Length < 64 + 648 || new string(read.ReadTag()) != "sbsp")
             {
                 ErrorHandler.AddError(new ErrorHandler.ErrorClass("Invalid File", Path.GetFileName(bspPath) + " is not a valid structure bsp file", "Open BSP Aborted"));
                 read.Close();
@@ -180,6 +180,8 @@ namespace Aether.ProjectClass
                 else
                     obj.VertexTex.Add(new OBJ.obj_VertexTexture(v.textureCoords.X, v.textureCoords.Y, v.textureCoords.Z));
             }
+            if (!Directory.Exists(Path.GetDirectoryName(SaveFile)))
+                Directory.CreateDirectory(Path.GetDirectoryName(SaveFile));
             obj.Save(SaveFile);
         }
 
