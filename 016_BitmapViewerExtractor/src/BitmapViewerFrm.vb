@@ -302,7 +302,7 @@ Friend Class BitmapViewerFrm
 
         Bitmapview.Height = Bitmapview.BitmapViewBox.Height + 75
 
-        TempImg = LoadBitmap(AppDomain.CurrentDomain.BaseDirectory + "\temp.dds")
+        TempImg = LoadBitmap(FileName)
         Bitmapview.BitmapViewBox.Image = TempImg
         Bitmapview.Show()
       
@@ -497,9 +497,10 @@ Friend Class BitmapViewerFrm
         ReDim result(BitmapSize)
         Try
             ' The source index is the bitmap's pixel offset plus the start offset plus 172, minus
-            ' one. If the range runs past the end of the tag, Array.Copy throws and extraction
+            ' one: that byte lands on the header's last byte (Seek 128), so one byte more than the
+            ' bitmap's size is copied. If the range runs past the end of the tag, Array.Copy throws and extraction
             ' stays disabled until another tag is opened.
-            Array.Copy(BitmapBytes, CInt(PixelOffTextBox.Text - 1 + StartOffset + 172), result, 0, BitmapSize)
+            Array.Copy(BitmapBytes, CInt(PixelOffTextBox.Text - 1 + StartOffset + 172), result, 0, BitmapSize + 1)
         Catch ex As Exception
             MessageBox.Show("Exception Information: " & vbNewLine & ex.ToString & vbNewLine & vbNewLine & "Bitmap MUST be saved in guerilla before extraction!", "Exception!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             FileClose(2)

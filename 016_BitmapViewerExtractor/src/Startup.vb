@@ -1,0 +1,5 @@
+Module Startup
+    <STAThread()> Sub Main()
+        Application.Run(New BitmapViewerFrm)
+    End Sub
+End Module
