@@ -498,8 +498,8 @@ Friend Class BitmapViewerFrm
         Try
             ' The source index is the bitmap's pixel offset plus the start offset plus 172, minus
             ' one: that byte lands on the header's last byte (Seek 128), so one byte more than the
-            ' bitmap's size is copied. If the range runs past the end of the tag, Array.Copy throws and extraction
-            ' stays disabled until another tag is opened.
+            ' bitmap's size is copied. If the range runs past the end of the tag, Array.Copy throws
+            ' and extraction stays disabled until another tag is opened.
             Array.Copy(BitmapBytes, CInt(PixelOffTextBox.Text - 1 + StartOffset + 172), result, 0, BitmapSize + 1)
         Catch ex As Exception
             MessageBox.Show("Exception Information: " & vbNewLine & ex.ToString & vbNewLine & vbNewLine & "Bitmap MUST be saved in guerilla before extraction!", "Exception!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
