@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -10,9 +11,16 @@ Public Class BitmapViewerFrmTests
     Private ReadOnly Viewer As New BitmapViewerFrm
     Private ReadOnly Captions As New List(Of String)
 
+    ''' <summary>
+    ''' The dialogs start in this test's folder, as after a first open and save (Mono's file dialog
+    ''' would otherwise start in the last folder any program used, which may be gone).
+    ''' </summary>
     Public Sub New()
         Directory.CreateDirectory(Folder)
         Viewer.Show()
+        For Each Name As String In {"StartDirectoryOpen", "StartDirectorySave"}
+            GetType(BitmapViewerFrm).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Viewer, Folder)
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -21,7 +29,8 @@ Public Class BitmapViewerFrmTests
 
     ''' <summary>
     ''' Runs Job while a timer answers the dialogs it opens: a file dialog gets FileName typed into
-    ''' its name box, a message box's caption is kept; both are then accepted.
+    ''' its name box, a message box's caption is kept; both are then accepted, after the tick, so
+    ''' that a dialog opened by the answer is answered too. Past 20 answers a dialog is cancelled.
     ''' </summary>
     Private Sub Answering(ByVal FileName As String, ByVal Job As Action)
         Dim Ticker As New Timer With {.Interval = 100}
@@ -31,7 +40,11 @@ Public Class BitmapViewerFrmTests
                 If Dialog Is Nothing Then Return
                 Dim NameBox As ComboBox = Dialog.Controls.OfType(Of ComboBox).FirstOrDefault(Function(Box) Box.GetType Is GetType(ComboBox) AndAlso Not Box.Text.EndsWith(")"))
                 If NameBox Is Nothing Then Captions.Add(Dialog.Text) Else NameBox.Text = FileName
-                Dialog.AcceptButton.PerformClick()
+                If Captions.Count > 20 Then
+                    Dialog.Close()
+                Else
+                    Dialog.BeginInvoke(New MethodInvoker(AddressOf Dialog.AcceptButton.PerformClick))
+                End If
             End Sub
         Ticker.Start()
         Try
