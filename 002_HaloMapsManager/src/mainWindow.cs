@@ -71,8 +71,8 @@ namespace HaloMapsManager {
         }
 
         private void mnu101_Open_Click(object sender, EventArgs e) {
-            // Passing a folder path to Process.Start opens it in the shell.
-            Process.Start(HaloHelper.HaloCEActiveMapsFolder);
+            // explorer.exe opens the folder (Mono cannot hand a bare folder path to the shell).
+            Process.Start("explorer.exe", HaloHelper.HaloCEActiveMapsFolder);
         }
 
         private void mnu103_Exit_Click(object sender, EventArgs e) {
