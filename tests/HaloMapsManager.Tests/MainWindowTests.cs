@@ -18,6 +18,9 @@ public class MainWindowTests : IDisposable
     readonly string install = Path.Combine(Root, Guid.NewGuid().ToString("N"));
     readonly string maps, sleep;
     mainWindow window;
+    // The tests of 010 and 011 run stand-in games; while this lock is held they start none.
+    readonly FileStream gameLock = new FileStream(Path.Combine(Path.GetTempPath(), "haloce-tests.lock"),
+                                                  FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite);
 
     static MainWindowTests()
     {
@@ -31,6 +34,7 @@ public class MainWindowTests : IDisposable
         Directory.CreateDirectory(maps);
         Registry.SetValue(HaloCEKey, "EXE Path", install);
         // Another suite's stand-in game may be running: the jobs refuse to work until it ends.
+        Assert.True(WaitFor(() => { try { gameLock.Lock(0, 1); return true; } catch (IOException) { return false; } }, 120));
         Assert.True(WaitFor(() => Process.GetProcessesByName("haloce").Length == 0, 120));
     }
 
@@ -38,6 +42,7 @@ public class MainWindowTests : IDisposable
     {
         if (window != null) window.Close();
         Directory.Delete(install, true);
+        gameLock.Dispose();
     }
 
     string MakeFile(string path, int megabytes)

@@ -16,6 +16,8 @@ Public Class MainWindowTests
     ReadOnly maps As String = Path.Combine(install, "maps")
     ReadOnly sleep As String = Path.Combine(maps, "Sleep")
     Dim window As mapsV3.MainWindow
+    ' The tests of 010 and 011 run stand-in games; while this lock is held they start none.
+    ReadOnly gameLock As New FileStream(Path.Combine(Path.GetTempPath(), "haloce-tests.lock"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Root, "registry"))
@@ -27,12 +29,21 @@ Public Class MainWindowTests
         MakeFile(Path.Combine(install, "haloce.exe"), 0)
         Registry.SetValue(HaloCEKey, "EXE Path", install)
         ' Another suite's stand-in game may be running: the jobs refuse to work until it ends.
+        Assert.True(WaitFor(Function()
+                                Try
+                                    gameLock.Lock(0, 1)
+                                    Return True
+                                Catch ex As IOException
+                                    Return False
+                                End Try
+                            End Function, 120))
         Assert.True(WaitFor(Function() Process.GetProcessesByName("haloce").Length = 0, 120))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If window IsNot Nothing Then window.Close()
         Directory.Delete(install, True)
+        gameLock.Dispose()
     End Sub
 
     Function MakeFile(file As String, megabytes As Integer) As String
