@@ -237,7 +237,7 @@ Public NotInheritable Class TagConversionScriptParser
                 oldsavaescriptlocationawesomelybinfix = ScriptFilename
                 oldsavestuff = SaveAsFilename
 
-                ScriptFilename = ScriptFilename & "\scripts\" & m.indexItem(intID).tagClass & ".xml"
+                ScriptFilename = ScriptFilename & "\Scripts\" & m.indexItem(intID).tagClass & ".xml"
                 If File.Exists(ScriptFilename) = False Then GoTo NextTag
 
                 SaveAsFilename = oldsavestuff & "\" & m.indexItem(intID).filePath & "." & Me.GetTagName(ScriptFilename)
@@ -403,7 +403,7 @@ Public NotInheritable Class TagConversionScriptParser
                                     MetaStruct(ChunkNumber).ParentStructureID = tagpos  'Sets the new structure's parent structure to Be the previous current structure
                                     MetaStruct(ChunkNumber).AlreadyInStructure = True 'Prevents double-dipping on data
                                     MetaStruct(ChunkNumber).OffsetInStructure = CInt(Val(s.GetAttribute(0))) 'Initializes the structure with the provided data
-                                    MetaStruct(ChunkNumber).BlockSize = Val(s.GetAttribute(1))
+                                    MetaStruct(ChunkNumber).BlockSize = Val(s.GetAttribute(2))
                                     MetaStruct(ChunkNumber).OffsetInMap = CurrentOffset + MetaStruct(ChunkNumber).OffsetInStructure 'Base Off the last structure's offset
 
                                     MetaStruct(ChunkNumber).RawDataBytes = New Byte(0) {}
@@ -555,14 +555,14 @@ Public NotInheritable Class TagConversionScriptParser
                                 Dim rawoffset As Integer = MetaStruct(CurrentParent).CurrentBlockStartOffset + Val(s.GetAttribute(1))
                                 Dim rawopt As Integer = Val(s.GetAttribute(2))
                                 If s.GetAttribute(3) = "Float" Then
-                                    m.GetSingles(rawoffset + MetaStruct(CurrentParent).OffsetInMap, 1, tempf)
+                                    m.GetSingles(rawoffset + MetaStruct(CurrentParent).StructureOffset, 1, tempf)
                                     HTCLib.HMTUtility.WriteSingle(MetaStruct(CurrentParent).MetaBytes, tempf(0) * rawopt, rawoffset)
                                 End If
                             ElseIf LCase(s.GetAttribute(0)) = "divide" Then
                                 Dim rawoffset As Integer = MetaStruct(CurrentParent).CurrentBlockStartOffset + Val(s.GetAttribute(1))
                                 Dim rawopt As Integer = Val(s.GetAttribute(2))
                                 If s.GetAttribute(3) = "Float" Then
-                                    m.GetSingles(rawoffset + MetaStruct(CurrentParent).OffsetInMap, 1, tempf)
+                                    m.GetSingles(rawoffset + MetaStruct(CurrentParent).StructureOffset, 1, tempf)
                                     HTCLib.HMTUtility.WriteSingle(MetaStruct(CurrentParent).MetaBytes, tempf(0) / rawopt, rawoffset)
                                 End If
                             End If
