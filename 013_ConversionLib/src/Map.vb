@@ -1,5 +1,4 @@
 Imports System.IO
-Imports HTCLib
 
 ''' <summary>
 ''' A map file of the game (its cache file): the 2048-byte header ('head' ... 'foot'), the tag index

@@ -20,8 +20,23 @@ Public Class ConversionTests
     Private ReadOnly Strings() As String = {"Test Map", "Made by the tests"}
     Private ReadOnly m As New Map
     Private ReadOnly StringsID, CollectionID As Integer
+    ''' <summary>
+    ''' The text of each error or warning the conversion showed; the dialog is closed at once, so a
+    ''' test that meets one goes on and fails on its result.
+    ''' </summary>
+    Private ReadOnly Shown As New List(Of String)
+    Private ReadOnly DialogCloser As New Timer With {.Interval = 50, .Enabled = True}
 
     Public Sub New()
+        AddHandler DialogCloser.Tick, Sub()
+                                          For Each f As Form In Application.OpenForms
+                                              If TypeOf f Is ErrorHandler OrElse TypeOf f Is Warning Then
+                                                  Shown.Add(f.Controls.Find(If(TypeOf f Is ErrorHandler, "ErrorDescription", "label1"), True)(0).Text)
+                                                  f.Close()
+                                                  Exit For
+                                              End If
+                                          Next
+                                      End Sub
         Host.Controls.Add(Bar)
         Dim t As New TestMap
         Dim texts(1) As Integer
@@ -46,6 +61,7 @@ Public Class ConversionTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If m.fs IsNot Nothing Then m.CloseFile()
+        DialogCloser.Dispose()
         Host.Dispose()
         Directory.Delete(Folder, True)
     End Sub
@@ -256,23 +272,12 @@ Public Class ConversionTests
                 </Struct>
             </Tag>
         xml.Save(script)
-        Dim shown As String = Nothing
-        Dim timer As New Timer With {.Interval = 50, .Enabled = True}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If TypeOf f Is ErrorHandler Then
-                                           shown = f.Controls.Find("ErrorDescription", True)(0).Text
-                                           f.Close()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
         Assert.Equal(0.0F, New TagConversionScriptParser(m, Bar).ParseScript(3, script, Path.Combine(Folder, "bad.commands")))
-        timer.Dispose()
-        Assert.Contains("Node Index (0 based): 3,", shown)
+        Dim listing As String = Assert.Single(Shown)
+        Assert.Contains("Node Index (0 based): 3,", listing)
         Assert.Contains("<Tag Name=""commands"" RevisionNumber=""1"">" & vbLf & "    <Struct Offset=""0"" Name=""Main"" Size=""8"">" & vbLf &
-                        "        <IntSwap Offset=""0""/>" & vbLf & "        <IntSwap Offset=""400""", shown.Replace(vbCrLf, vbLf))
-        Assert.Contains(vbLf & "    </Struct>" & vbLf & "</Tag>", shown.Replace(vbCrLf, vbLf))
+                        "        <IntSwap Offset=""0""/>" & vbLf & "        <IntSwap Offset=""400""", listing.Replace(vbCrLf, vbLf))
+        Assert.Contains(vbLf & "    </Struct>" & vbLf & "</Tag>", listing.Replace(vbCrLf, vbLf))
     End Sub
 
 End Class
