@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using BSP_Tag_Converter_V2_5.Properties;
 using TagInterfaceV2;
 using BEDLL;
+using HexTools;
 
 namespace BSP_Tag_Converter_V2_5
 {
@@ -386,7 +387,7 @@ namespace BSP_Tag_Converter_V2_5
                     // The marker file sits in the BSP's data folder and is named
                     // "<bsp>_markers.txt".
                     BSPLocation = Path.GetDirectoryName(CurrentBSP).Replace("tags", "data") + "\\" + Path.GetFileNameWithoutExtension(CurrentBSP) + "_markers.txt";
-                    SW = new StreamWriter(File.OpenWrite(BSPLocation));
+                    SW = new StreamWriter(File.Create(BSPLocation));
                     // The layout is a header line, the marker count, then three lines per marker:
                     // name, tab-separated position (x, y, z) and tab-separated rotation (x, y, z,
                     // w).
@@ -513,7 +514,7 @@ namespace BSP_Tag_Converter_V2_5
             string Extension = "";
             // Grown one slot at a time. The order follows ShadersArray and, within each shader,
             // the map order below.
-            string[] BitmPaths = new String[0];
+            string[] BitmPaths = new string[0];
 
             foreach (ShaderBase Shader in ShadersArray)
             {
@@ -1317,7 +1318,7 @@ namespace BSP_Tag_Converter_V2_5
             SaveScriptDlg.FileName = "Post BSP Conversion Script by CalraTix V1_0";
             if (SaveScriptDlg.ShowDialog() != DialogResult.Cancel)
             {
-                BinaryWriter Writer = new BinaryWriter(File.OpenWrite(SaveScriptDlg.FileName));
+                BinaryWriter Writer = new BinaryWriter(File.Create(SaveScriptDlg.FileName));
                 Writer.Write(Resources.ScriptFile);
                 Writer.Close();
             }
@@ -1327,6 +1328,11 @@ namespace BSP_Tag_Converter_V2_5
         {
             AboutForm About = new AboutForm();
             About.ShowDialog();
+        }
+
+        private void exitToolStripMenuItem_Click(object sender, EventArgs e)
+        {
+            this.Close();
         }
 
     }

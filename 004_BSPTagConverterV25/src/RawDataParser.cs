@@ -3,7 +3,6 @@ using System.IO;
 using System.Windows.Forms;
 using System.CodeDom.Compiler;
 using Microsoft.CSharp;
-using Interface_397;
 
 namespace BSP_Tag_Converter_V2_5
 {

@@ -100,6 +100,8 @@ namespace BSP_Tag_Converter_V2_5
                 case "shader_model":
                     Shader_Model = new ShaderModel();
 
+                    Shader_Model.Initialise(EReader);
+
                     MainDiffuse = Shader_Model.DiffuseMap;
                     break;
                 case "shader_transparent_chicago":
@@ -150,6 +152,8 @@ namespace BSP_Tag_Converter_V2_5
                 case "shader_transparent_plasma":
                     Shader_Transparent_Plasma = new ShaderTransparentPlasma();
 
+                    Shader_Transparent_Plasma.Initialise(EReader);
+
                     MainDiffuse = Shader_Transparent_Plasma.PrimaryNoiseMap;
                     break;
                 case "shader_transparent_water":
@@ -161,6 +165,13 @@ namespace BSP_Tag_Converter_V2_5
                     break;
             }
         }
+    }
+
+    /// <summary>
+    /// A plain "shader" tag: it lists no maps.
+    /// </summary>
+    public struct Shader
+    {
     }
 
     /// <summary>
