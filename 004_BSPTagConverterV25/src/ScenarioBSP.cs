@@ -46,6 +46,21 @@ namespace BSP_Tag_Converter_V2_5
         }
     }
 
+    static class TagNames
+    {
+        /// <summary>
+        /// Reads a tag reference's name: its length sits at LengthAt in the record, the name
+        /// itself at NameAt, after all the section's records.
+        /// </summary>
+        public static string Read(EndianReader EReader, int LengthAt, int NameAt)
+        {
+            EReader.Position = LengthAt;
+            int StringLength = EReader.ReadInt32();
+            EReader.Position = NameAt;
+            return EReader.ReadASCIIString(StringLength);
+        }
+    }
+
     // Sections that are only skipped: their records are counted, never read.
     struct Nodes { }
     struct Leaves { }
@@ -179,10 +194,7 @@ namespace BSP_Tag_Converter_V2_5
         public void Initialise(EndianReader EReader, int Offset, int BlockNumber, int StringOff, int BlockCount)
         {
             this.BlockSize = 16;
-            EReader.Position = (BlockNumber * this.BlockSize) + Offset + 8;
-            int StringLength = EReader.ReadInt32();
-            EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff;
-            this.LensFlare = EReader.ReadASCIIString(StringLength);
+            this.LensFlare = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 8, (BlockCount * this.BlockSize) + Offset + StringOff);
         }
     }
 
@@ -267,12 +279,9 @@ namespace BSP_Tag_Converter_V2_5
         public void Initialise(EndianReader EReader, int Offset, int BlockNumber, int StringOff, int BlockCount)
         {
             this.BlockSize = 64;
-            EReader.Position = (this.BlockSize * BlockNumber) + Offset + 44;
-            int StringLength = EReader.ReadInt32();
             EReader.Position = (this.BlockSize * BlockNumber) + Offset + 52;
             this.Verticies = new Clusters_Mirrors_Verts[EReader.ReadInt32()];
-            EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff;
-            this.Shader = EReader.ReadASCIIString(StringLength);
+            this.Shader = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 44, (BlockCount * this.BlockSize) + Offset + StringOff);
         }
     }
 
@@ -319,10 +328,7 @@ namespace BSP_Tag_Converter_V2_5
         public void Initialise(EndianReader EReader, int Offset, int BlockNumber, int StringOff, int BlockCount)
         {
             this.BlockSize = 136;
-            EReader.Position = (this.BlockSize * BlockNumber) + Offset + 40;
-            int StringLength = EReader.ReadInt32();
-            EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff;
-            this.Fog = EReader.ReadASCIIString(StringLength);
+            this.Fog = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 40, (BlockCount * this.BlockSize) + Offset + StringOff);
         }
     }
 
@@ -339,17 +345,9 @@ namespace BSP_Tag_Converter_V2_5
         public void Initialise(EndianReader EReader, int Offset, int BlockNumber, int StringOff, int BlockCount)
         {
             this.BlockSize = 240;
-            EReader.Position = (this.BlockSize * BlockNumber) + Offset + 40;
-            int ParticleLength = EReader.ReadInt32();
-            EReader.Position = (this.BlockSize * BlockNumber) + Offset + 136;
-            int WindLength = EReader.ReadInt32();
-            EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff;
-            this.ParticleSystem = EReader.ReadASCIIString(ParticleLength);
-            if (ParticleLength > 0)
-            {
-                EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff + ParticleLength + 1;
-            }
-            this.Wind = EReader.ReadASCIIString(WindLength);
+            this.ParticleSystem = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 40, (BlockCount * this.BlockSize) + Offset + StringOff);
+            int WindOff = (this.ParticleSystem.Length > 0) ? this.ParticleSystem.Length + 1 : 0;
+            this.Wind = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 136, (BlockCount * this.BlockSize) + Offset + StringOff + WindOff);
         }
     }
 
@@ -394,10 +392,7 @@ namespace BSP_Tag_Converter_V2_5
         public void Initialise(EndianReader EReader, int Offset, int BlockNumber, int StringOff, int BlockCount)
         {
             this.BlockSize = 116;
-            EReader.Position = (this.BlockSize * BlockNumber) + Offset + 40;
-            int StringLength = EReader.ReadInt32();
-            EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff;
-            this.BackSound = EReader.ReadASCIIString(StringLength);
+            this.BackSound = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 40, (BlockCount * this.BlockSize) + Offset + StringOff);
         }
     }
 
@@ -412,10 +407,7 @@ namespace BSP_Tag_Converter_V2_5
         public void Initialise(EndianReader EReader, int Offset, int BlockNumber, int StringOff, int BlockCount)
         {
             this.BlockSize = 80;
-            EReader.Position = (this.BlockSize * BlockNumber) + Offset + 40;
-            int StringLength = EReader.ReadInt32();
-            EReader.Position = (BlockCount * this.BlockSize) + Offset + StringOff;
-            this.SoundEnvironment = EReader.ReadASCIIString(StringLength);
+            this.SoundEnvironment = TagNames.Read(EReader, (this.BlockSize * BlockNumber) + Offset + 40, (BlockCount * this.BlockSize) + Offset + StringOff);
         }
     }
 
