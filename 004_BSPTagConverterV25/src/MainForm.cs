@@ -789,7 +789,9 @@ namespace BSP_Tag_Converter_V2_5
         {
             if (File.Exists(Application.StartupPath + "\\BEDLLDebug.txt"))
             {
-                System.Diagnostics.Process.Start(Application.StartupPath + "\\BEDLLDebug.txt");
+                // explorer.exe opens the file (Mono cannot hand a bare document path to the shell);
+                // the quotes keep the path one argument, backslash included.
+                System.Diagnostics.Process.Start("explorer.exe", "\"" + Application.StartupPath + "\\BEDLLDebug.txt\"");
             }
             else
             {
@@ -811,16 +813,17 @@ namespace BSP_Tag_Converter_V2_5
             }
         }
         /// <summary>
-        /// Passing a folder path to Process.Start opens it in Explorer. The data folder is the tags
-        /// folder with "tags" swapped for "data", the same rule used for all output paths.
+        /// explorer.exe opens the folder (Mono cannot hand a bare folder path to the shell). The data
+        /// folder is the tags folder with "tags" swapped for "data", the same rule used for all
+        /// output paths.
         /// </summary>
         public void GoToData()
         {
-            System.Diagnostics.Process.Start(Settings.TagsFolder.Replace("tags", "data"));
+            System.Diagnostics.Process.Start("explorer.exe", Settings.TagsFolder.Replace("tags", "data"));
         }
         public void GoToTags()
         {
-            System.Diagnostics.Process.Start(Settings.TagsFolder);
+            System.Diagnostics.Process.Start("explorer.exe", Settings.TagsFolder);
         }
         /// <summary>
         /// Parses the BSP, loads every distinct shader its lightmap materials reference and

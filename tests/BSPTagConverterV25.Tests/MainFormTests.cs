@@ -211,16 +211,33 @@ namespace BSP_Tag_Converter_V2_5.Tests
         }
 
         [Fact]
-        public void DebugFileAndAbout()
+        public void DebugFileFoldersAndAbout()
         {
-            Start(new SettingsStruct());
-            string debug = Application.StartupPath + "\\BEDLLDebug.txt";
-            File.WriteAllText(debug, "error");
-            Menu(null, "File", "Delete Bitmap Debug File");
-            Assert.False(File.Exists(debug));
-            Menu(null, "File", "View Bitmap Debug File");
-            Menu(null, "About...");
-            Assert.Equal(new[] { "Delete Debug?", "No Errors", "About" }, Captions);
+            // The folders and the debug file open through the explorer.exe stand-in (stubs/explorer).
+            string log = Path.Combine(Root, "explorer.log");
+            string path = Environment.GetEnvironmentVariable("PATH");
+            Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/explorer")) + ":" + path);
+            Environment.SetEnvironmentVariable("EXPLORER_LOG", log);
+            try
+            {
+                Start(new SettingsStruct());
+                string debug = Application.StartupPath + "\\BEDLLDebug.txt";
+                File.WriteAllText(debug, "error");
+                Menu(null, "File", "View Bitmap Debug File");
+                Menu(null, "File", "Goto...", "Data Folder");
+                Menu(null, "File", "Goto...", "Tags Folder");
+                Menu(null, "File", "Delete Bitmap Debug File");
+                Assert.False(File.Exists(debug));
+                Menu(null, "File", "View Bitmap Debug File");
+                Menu(null, "About...");
+                Assert.Equal(new[] { "Delete Debug?", "No Errors", "About" }, Captions);
+                for (int wait = 0; wait < 50 && (!File.Exists(log) || File.ReadAllLines(log).Length < 3); wait++) System.Threading.Thread.Sleep(100);
+                Assert.Equal(new[] { "explorer.exe " + debug, "explorer.exe " + Root + "/data", "explorer.exe " + Tags }, File.ReadAllLines(log));
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("PATH", path);
+            }
         }
 
         [Fact]
