@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using BSP_Tag_Converter_V2_5.Properties;
 using TagInterfaceV2;
 using BEDLL;
+using HexTools;
 
 namespace BSP_Tag_Converter_V2_5
 {
@@ -386,7 +387,7 @@ namespace BSP_Tag_Converter_V2_5
                     // The marker file sits in the BSP's data folder and is named
                     // "<bsp>_markers.txt".
                     BSPLocation = Path.GetDirectoryName(CurrentBSP).Replace("tags", "data") + "\\" + Path.GetFileNameWithoutExtension(CurrentBSP) + "_markers.txt";
-                    SW = new StreamWriter(File.OpenWrite(BSPLocation));
+                    SW = new StreamWriter(File.Create(BSPLocation));
                     // The layout is a header line, the marker count, then three lines per marker:
                     // name, tab-separated position (x, y, z) and tab-separated rotation (x, y, z,
                     // w).
@@ -513,7 +514,7 @@ namespace BSP_Tag_Converter_V2_5
             string Extension = "";
             // Grown one slot at a time. The order follows ShadersArray and, within each shader,
             // the map order below.
-            string[] BitmPaths = new String[0];
+            string[] BitmPaths = new string[0];
 
             foreach (ShaderBase Shader in ShadersArray)
             {
@@ -788,7 +789,9 @@ namespace BSP_Tag_Converter_V2_5
         {
             if (File.Exists(Application.StartupPath + "\\BEDLLDebug.txt"))
             {
-                System.Diagnostics.Process.Start(Application.StartupPath + "\\BEDLLDebug.txt");
+                // explorer.exe opens the file (Mono cannot hand a bare document path to the shell);
+                // the quotes keep the path one argument, backslash included.
+                System.Diagnostics.Process.Start("explorer.exe", "\"" + Application.StartupPath + "\\BEDLLDebug.txt\"");
             }
             else
             {
@@ -810,16 +813,17 @@ namespace BSP_Tag_Converter_V2_5
             }
         }
         /// <summary>
-        /// Passing a folder path to Process.Start opens it in Explorer. The data folder is the tags
-        /// folder with "tags" swapped for "data", the same rule used for all output paths.
+        /// explorer.exe opens the folder (Mono cannot hand a bare folder path to the shell). The data
+        /// folder is the tags folder with "tags" swapped for "data", the same rule used for all
+        /// output paths.
         /// </summary>
         public void GoToData()
         {
-            System.Diagnostics.Process.Start(Settings.TagsFolder.Replace("tags", "data"));
+            System.Diagnostics.Process.Start("explorer.exe", Settings.TagsFolder.Replace("tags", "data"));
         }
         public void GoToTags()
         {
-            System.Diagnostics.Process.Start(Settings.TagsFolder);
+            System.Diagnostics.Process.Start("explorer.exe", Settings.TagsFolder);
         }
         /// <summary>
         /// Parses the BSP, loads every distinct shader its lightmap materials reference and
@@ -1317,7 +1321,7 @@ namespace BSP_Tag_Converter_V2_5
             SaveScriptDlg.FileName = "Post BSP Conversion Script by CalraTix V1_0";
             if (SaveScriptDlg.ShowDialog() != DialogResult.Cancel)
             {
-                BinaryWriter Writer = new BinaryWriter(File.OpenWrite(SaveScriptDlg.FileName));
+                BinaryWriter Writer = new BinaryWriter(File.Create(SaveScriptDlg.FileName));
                 Writer.Write(Resources.ScriptFile);
                 Writer.Close();
             }
@@ -1327,6 +1331,11 @@ namespace BSP_Tag_Converter_V2_5
         {
             AboutForm About = new AboutForm();
             About.ShowDialog();
+        }
+
+        private void exitToolStripMenuItem_Click(object sender, EventArgs e)
+        {
+            this.Close();
         }
 
     }
