@@ -1,7 +1,8 @@
 ''' <summary>
-''' Answers the modal windows a job opens, the latest first: a file dialog gets the next of the
-''' given paths typed into its name box; then its Open, Save, OK or Yes button is clicked (a window
-''' with none is closed). A notice popup is dismissed. What the windows showed is kept.
+''' Answers the modal windows a job opens, the latest first: the next of the given paths (or texts)
+''' is typed into a file dialog's name box, or another window's first text box; then its Open, Save,
+''' OK or Yes button is clicked (a window with none is closed). A notice popup is dismissed. What
+''' the windows showed is kept.
 ''' </summary>
 Friend Class Answer
     Implements IDisposable
@@ -47,7 +48,8 @@ Friend Class Answer
                 Dim texts = f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                     .Where(Function(i) i.FieldType Is GetType(String)).Select(Function(i) CStr(i.GetValue(f)))
                 Shown.Add(f.Text & ": " & String.Join(" ", controls.Select(Function(c) c.Text).Concat(texts)))
-                Dim name As ComboBox = controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                Dim name As Control = controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                If name Is Nothing Then name = controls.OfType(Of TextBox)().FirstOrDefault()
                 If name IsNot Nothing AndAlso Paths.Count > 0 Then name.Text = Paths.Dequeue()
                 CType(sender, Timer).Enabled = False
                 Start()

@@ -21,8 +21,10 @@ Public Class MainFormTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Main IsNot Nothing Then Main.Dispose()
-        File.Delete(Globals.SettingsFile)
-        File.Delete(Path.Combine(Application.StartupPath, "Scripts", "cmds.xml"))
+        If InProgram() Then
+            File.Delete(Globals.SettingsFile)
+            File.Delete(Path.Combine(Application.StartupPath, "Scripts", "cmds.xml"))
+        End If
         Directory.Delete(Folder, True)
     End Sub
 

@@ -20,13 +20,18 @@ Module RunAsProgram
         End Try
     End Function
 
+    ''' <summary>Whether this is the test assembly started as a program, beside its build output.</summary>
+    Function InProgram() As Boolean
+        Return Path.GetFullPath(Application.StartupPath) = Path.GetDirectoryName(GetType(RunAsProgram).Assembly.Location)
+    End Function
+
     ''' <summary>
     ''' Under the test host, runs the calling test in a program of its own and returns True; in that
     ''' program returns False, so the test goes on.
     ''' </summary>
     Function RanAsProgram(ByVal test As Object, <CallerMemberName> Optional ByVal name As String = "") As Boolean
+        If InProgram() Then Return False
         Dim self As String = test.GetType().Assembly.Location
-        If Path.GetFullPath(Application.StartupPath) = Path.GetDirectoryName(self) Then Return False
         Dim run As New ProcessStartInfo("mono", """" & self & """ " & test.GetType().FullName & " " & name) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         ' A home of its own, with the desktop folder the file dialogs open on: Mono keeps its list

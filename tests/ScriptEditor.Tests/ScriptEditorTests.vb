@@ -10,40 +10,8 @@ Public Class ScriptEditorTests
     Private ReadOnly Folder As String = Path.Combine(Application.StartupPath, "Scripts")
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        If InProgram() AndAlso Directory.Exists(Folder) Then Directory.Delete(Folder, True)
     End Sub
-
-    ''' <summary>Answers each modal window the job opens: the tag class box gets the given class,
-    ''' a message box is answered Yes or OK.</summary>
-    Private Class Answer
-        Implements IDisposable
-
-        Private WithEvents Clock As New Timer With {.Interval = 100, .Enabled = True}
-        Private ReadOnly TagClass As String
-
-        Public Sub New(ByVal tagClass As String)
-            Me.TagClass = tagClass
-        End Sub
-
-        Private Sub Clock_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Clock.Tick
-            For Each f As Form In Application.OpenForms
-                If TypeOf f Is ScriptEditor.InputTagClass Then
-                    CType(f, ScriptEditor.InputTagClass).TextBox1.Text = TagClass
-                    CType(f, ScriptEditor.InputTagClass).OwnerButton1.PerformClick()
-                    Exit Sub
-                ElseIf f.Modal Then
-                    For Each c As Control In f.Controls
-                        If TypeOf c Is Button AndAlso "Yes OK".Contains(c.Text.Replace("&", "")) Then CType(c, Button).PerformClick()
-                    Next
-                    Exit Sub
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Clock.Dispose()
-        End Sub
-    End Class
 
     Private Sub Script(ByVal name As String, ByVal size As Integer)
         Directory.CreateDirectory(Folder)
