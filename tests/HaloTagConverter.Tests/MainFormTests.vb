@@ -20,11 +20,11 @@ Public Class MainFormTests
     Private Main As MainForm
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Main IsNot Nothing Then Main.Dispose()
         If InProgram() Then
             File.Delete(Globals.SettingsFile)
             File.Delete(Path.Combine(Application.StartupPath, "Scripts", "cmds.xml"))
         End If
+        If Main IsNot Nothing Then Main.Dispose()
         Directory.Delete(Folder, True)
     End Sub
 
