@@ -146,7 +146,7 @@ namespace Aether
             // BspGroupBox
             // 
             this.AutoScaleDimensions = new System.Drawing.SizeF(6F, 13F);
-            this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font;
+            this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Inherit;
             this.Controls.Add(this.bspBox);
             this.Name = "BspGroupBox";
             this.Size = new System.Drawing.Size(344, 302);

@@ -240,7 +240,7 @@ namespace Aether
 			Rectangle iRectangle = new Rectangle(0, 0, iWidth, iHeight);
 			BitmapData iBitmapData = iBitmap.LockBits(iRectangle, ImageLockMode.WriteOnly, PixelFormat.Format32bppArgb);
 
-			Il.ilConvertImage(Il.IL_RGBA, Il.IL_BYTE);
+			Il.ilConvertImage(Il.IL_RGBA, Il.IL_UNSIGNED_BYTE);
 			Il.ilCopyPixels(0, 0, 0, iWidth, iHeight, 1, Il.IL_BGRA, Il.IL_UNSIGNED_BYTE, iBitmapData.Scan0);
 
 			int iLoadError = 0;

@@ -8,6 +8,7 @@ using System.Windows.Forms;
 
 using Aether.Settings;
 
+using HexTools;
 using TagInterfaceV2;
 
 using A = Aether.Settings.SettingsManager;
@@ -699,7 +700,8 @@ namespace Aether
             }
             else
             {
-                this.lockType = temp;
+                // A window locked to Settings only unlocks once the folder is suitable.
+                this.lockType = temp == LockType.SettingsOnly ? LockType.NoProject : temp;
             }
         }
 
