@@ -109,7 +109,7 @@ namespace Aether.Tests
         /// <summary>
         /// As MainForm saves: 16 zero bytes, then the project.
         /// </summary>
-        static void Save(Project project, string file)
+        internal static void Save(Project project, string file)
         {
             using (EndianWriter writer = new EndianWriter(file, EndianState.Little, true))
             {

@@ -1,0 +1,97 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+
+namespace Aether.Tests
+{
+    /// <summary>
+    /// While in use, a timer hands the dialog on top to the steps in turn: a step that takes it
+    /// returns true and the next step waits for the next dialog. Once the steps are used up, any
+    /// further dialog is noted in Unexpected and closed.
+    /// </summary>
+    public class Answers : IDisposable
+    {
+        readonly Queue<Func<Form, bool>> steps;
+        readonly Timer ticker = new Timer { Interval = 100 };
+        public readonly List<string> Unexpected = new List<string>();
+
+        public Answers(params Func<Form, bool>[] steps)
+        {
+            this.steps = new Queue<Func<Form, bool>>(steps);
+            ticker.Tick += delegate
+            {
+                Form top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
+                if (top == null) return;
+                if (this.steps.Count == 0)
+                {
+                    Unexpected.Add(top.Text);
+                    top.Close();
+                }
+                else if (this.steps.Peek()(top))
+                    this.steps.Dequeue();
+            };
+            ticker.Start();
+        }
+
+        public void Dispose()
+        {
+            ticker.Dispose();
+        }
+
+        public static T Field<T>(object owner, string name)
+        {
+            return (T)owner.GetType().GetField(name, BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).GetValue(owner);
+        }
+
+        /// <summary>
+        /// Clicks the button of that text, once the current event is done.
+        /// </summary>
+        public static void Press(Control owner, string text)
+        {
+            Button button = All(owner).OfType<Button>().First(b => b.Text == text);
+            owner.BeginInvoke(new MethodInvoker(button.PerformClick));
+        }
+
+        public static IEnumerable<Control> All(Control owner)
+        {
+            foreach (Control c in owner.Controls)
+            {
+                yield return c;
+                foreach (Control d in All(c)) yield return d;
+            }
+        }
+
+        /// <summary>
+        /// A message box or dialog of that caption: presses its button.
+        /// </summary>
+        public static Func<Form, bool> Click(string caption, string button)
+        {
+            return f => { if (f.Text != caption) return false; Press(f, button); return true; };
+        }
+
+        /// <summary>
+        /// A file dialog: types the name and accepts.
+        /// </summary>
+        public static Func<Form, bool> Choose(string name)
+        {
+            return f =>
+            {
+                ComboBox box = All(f).OfType<ComboBox>().FirstOrDefault(b => b.GetType() == typeof(ComboBox) && !b.Text.EndsWith(")"));
+                if (box == null) return false;
+                box.Text = name;
+                f.BeginInvoke(new MethodInvoker(((Button)f.AcceptButton).PerformClick));
+                return true;
+            };
+        }
+
+        /// <summary>
+        /// A window of type T, once act takes it.
+        /// </summary>
+        public static Func<Form, bool> On<T>(Func<T, bool> act) where T : Form
+        {
+            return f => f is T && act((T)f);
+        }
+    }
+}
