@@ -8,14 +8,16 @@ namespace Aether.Tests
 {
     /// <summary>
     /// While in use, a timer hands the dialog on top to the steps in turn: a step that takes it
-    /// returns true and the next step waits for the next dialog. Once the steps are used up, any
-    /// further dialog is noted in Unexpected and closed.
+    /// returns true and the next step waits for the next dialog. Once the steps are used up, or
+    /// when a dialog waits 20 seconds for a step that does not take it, the dialog is noted in
+    /// Unexpected and closed.
     /// </summary>
     public class Answers : IDisposable
     {
         readonly Queue<Func<Form, bool>> steps;
         readonly Timer ticker = new Timer { Interval = 100 };
         public readonly List<string> Unexpected = new List<string>();
+        DateTime taken = DateTime.Now;
 
         public Answers(params Func<Form, bool>[] steps)
         {
@@ -24,13 +26,17 @@ namespace Aether.Tests
             {
                 Form top = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Modal);
                 if (top == null) return;
-                if (this.steps.Count == 0)
+                if (this.steps.Count == 0 || DateTime.Now - taken > TimeSpan.FromSeconds(20))
                 {
                     Unexpected.Add(top.Text);
                     top.Close();
+                    taken = DateTime.Now;
                 }
                 else if (this.steps.Peek()(top))
+                {
                     this.steps.Dequeue();
+                    taken = DateTime.Now;
+                }
             };
             ticker.Start();
         }

@@ -29,6 +29,8 @@ namespace Aether.Tests
             project = hek.Folder + "test.aeth";
             ProjectTests.Save(new Project(hek.Scenario()), project);
             hek.ShadersAndBitmaps();
+            // The bitmap window's file dialogs start here (else in the last folder Mono's dialogs used).
+            Directory.CreateDirectory(hek.Path_("data\\levels\\test"));
         }
 
         public void Dispose()
@@ -167,7 +169,8 @@ namespace Aether.Tests
         [Fact]
         public void EditLightmapExportsAndImportsFramesAndSavesTheBitmap()
         {
-            string image = hek.Folder + "in.png";
+            string folder = hek.Path_("data\\levels\\test\\");
+            string image = folder + "in.png";
             Color[] colours = { Color.FromArgb(0xF8, 0, 0), Color.FromArgb(0, 0xFC, 0), Color.FromArgb(0, 0, 0xF8), Color.Black,
                 Color.FromArgb(0xF8, 0xFC, 0xF8), Color.FromArgb(8, 4, 0), Color.FromArgb(0, 0, 8), Color.FromArgb(0xF8, 0, 0) };
             using (Bitmap input = new Bitmap(4, 2, PixelFormat.Format32bppArgb))
@@ -187,7 +190,7 @@ namespace Aether.Tests
                     Press(boxes[0], "Export");
                     return true;
                 }),
-                Choose(hek.Folder + "frame0.png"),
+                Choose("frame0.png"),
                 On<Import>(f =>
                 {
                     boxes[0].ResizeBitmap = true;
@@ -195,7 +198,7 @@ namespace Aether.Tests
                     Press(boxes[0], "Import");
                     return true;
                 }),
-                Choose(image),
+                Choose("in.png"),
                 On<Import>(f =>
                 {
                     if (boxes[0].CurrentStatus != BitmapGroupBox.WorkStatus.ResizeDialog) return false;
@@ -211,7 +214,7 @@ namespace Aether.Tests
                     Press(boxes[1], "Import");
                     return true;
                 })(f),
-                Choose(image),
+                Choose("in.png"),
                 f => done(f) && On<Import>(i => { i.saveButton.PerformClick(); i.Close(); return true; })(f)))
             {
                 Field<BspGroupBox>(form, "BG").viewBitmapButton.PerformClick();
@@ -219,7 +222,7 @@ namespace Aether.Tests
             }
 
             Assert.Equal(2, boxes.Length);
-            using (Bitmap exported = new Bitmap(hek.Folder + "frame0.png"))
+            using (Bitmap exported = new Bitmap(folder + "frame0.png"))
                 Assert.Equal(new Size(4, 4), exported.Size);
             Assert.Equal(SettingsObject.DitherType.FilterLite, dither);
             Project_Bitmap bitmap = new Project_Bitmap(new TagReference("bitm".ToCharArray(), "levels\\test\\test_a_lightmaps"));
