@@ -533,6 +533,8 @@ Namespace DefaultNamespace
 		End Sub
 
 		Private Sub TreeView1Closed(ByVal sender As System.Object, ByVal e As System.EventArgs)
+			' When the main window closes, Form_OnClose has already closed every map.
+			If MapArray(CurrentFileIndex) Is Nothing Then Exit Sub
 			' Removing an item breaks the running For Each, so the loop restarts from the top
 			' after each removal. The list box entry is removed first, while IndexOf can still
 			' find C.
