@@ -163,13 +163,14 @@ namespace HaloMapsManager {
         }
 
         /// <summary>
-        /// Starts haloce.exe with the given arguments, in the install folder.
+        /// Starts haloce.exe with the given arguments, in the install folder; without an install
+        /// (no folder in the registry) or a game there, it shows why and starts nothing.
         /// </summary>
         public void LaunchHalo(string arguments) {
-            ProcessStartInfo startInfo = new ProcessStartInfo(Path.Combine(HaloCEFolder, "haloce.exe"), arguments);
-            startInfo.WorkingDirectory = HaloCEFolder;
-            startInfo.UseShellExecute = false;
             try {
+                ProcessStartInfo startInfo = new ProcessStartInfo(Path.Combine(HaloCEFolder, "haloce.exe"), arguments);
+                startInfo.WorkingDirectory = HaloCEFolder;
+                startInfo.UseShellExecute = false;
                 Process.Start(startInfo);
             } catch (Exception ex) {
                 MessageBox.Show(MainWindow, ex.Message, "Launch Error", MessageBoxButtons.OK, MessageBoxIcon.Warning);

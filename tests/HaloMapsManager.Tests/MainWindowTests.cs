@@ -233,6 +233,15 @@ public class MainWindowTests : IDisposable
     }
 
     [Fact]
+    public void RunHalo_WithoutAnInstall_IsRefusedWithAMessage()
+    {
+        Registry.LocalMachine.OpenSubKey(@"SOFTWARE\Microsoft\Microsoft Games\Halo CE", true).DeleteValue("EXE Path");
+        Open();
+        Assert.Single(Answering(() => Item("stripLaunch").PerformClick(), Answer(DialogResult.OK)));
+        Assert.True(window.Visible);
+    }
+
+    [Fact]
     public void WhileHaloRuns_ImportDeleteMoveAndRunHaloAreRefused()
     {
         MakeFile(Path.Combine(maps, "a.map"), 1);
