@@ -71,7 +71,13 @@ namespace BSP_Tag_Converter_V2_5
             ProgressForm ProgForm = new ProgressForm();
             ProgForm.CurrentProgBar.Step = 1;
             ProgForm.Show();
+            // The progress form closes once the sections are read, or once one fails to read.
+            try { Initialise(EReader, ProgForm); }
+            finally { ProgForm.Dispose(); }
+        }
 
+        private void Initialise(EndianReader EReader, ProgressForm ProgForm)
+        {
             //set header stuff first for reading lightmaps bitmap string
             this.BlockOffset = 712;
             EReader.Position = 72;
@@ -525,9 +531,6 @@ namespace BSP_Tag_Converter_V2_5
                 this._Markers[i].Initialise(EReader, this.BlockOffset, i);
             }
             this.BlockOffset += (this._Markers.Length * 60);
-
-            // Closes the progress form once the markers are read.
-            ProgForm.Dispose();
         }
     }
 

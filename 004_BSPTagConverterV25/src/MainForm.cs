@@ -167,7 +167,8 @@ namespace BSP_Tag_Converter_V2_5
                     Test.Position = 36;
                     if (Test.ReadASCIIString(4) == "sbsp")
                     {
-                        LoadBSP(OpenBSPDlg.FileName);
+                        // A tag that fails to parse is cancelled: the BSP loaded before stays.
+                        if (!LoadBSP(OpenBSPDlg.FileName)) { Test.Close(); return; }
                         CurrentBSP = OpenBSPDlg.FileName;
                         CurrentBSPLbl.Text = "Current BSP: " + Path.GetFileNameWithoutExtension(CurrentBSP);
                         // The conversion commands stay disabled until a BSP has loaded, because
@@ -827,15 +828,18 @@ namespace BSP_Tag_Converter_V2_5
         }
         /// <summary>
         /// Parses the BSP, loads every distinct shader its lightmap materials reference and
-        /// rebuilds the shader tree. The form is disabled for the duration.
+        /// rebuilds the shader tree. The form is disabled for the duration. Returns false, with the
+        /// BSP loaded before left as it was, when the parser fails.
         /// </summary>
-        public void LoadBSP(string BSPFile)
+        public bool LoadBSP(string BSPFile)
         {
             this.Enabled = false;
 
             //Load BSP YAY
             BSPParser Parser = new BSPParser();
-            BSP = Parser.LoadBSP(BSPFile);
+            BSPStruct Parsed = Parser.LoadBSP(BSPFile);
+            if (Parsed._Lightmaps == null) { this.Enabled = true; return false; }
+            BSP = Parsed;
 
             //Get Shaders From Shader Path Extracted From BSP
             ShadersArray = new ShaderBase[0];
@@ -1205,6 +1209,7 @@ namespace BSP_Tag_Converter_V2_5
 
             this.Enabled = true;
             this.Activate();
+            return true;
         }
         #endregion
 

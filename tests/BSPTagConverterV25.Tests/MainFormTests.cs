@@ -260,14 +260,17 @@ namespace BSP_Tag_Converter_V2_5.Tests
         }
 
         [Fact]
-        public void ACorruptLevelIsReportedAndGivesNoSections()
+        public void ADamagedLevelIsReportedAndCancelled_TheLoadedOneStays()
         {
-            byte[] data = LevelFiles.Level(false);
-            BitConverter.GetBytes(-1).CopyTo(data, 312);
-            string level = LevelFiles.Write(Root, "bad.scenario_structure_bsp", data);
-            BSPStruct bsp = Show(() => new BSPParser().LoadBSP(level));
-            Assert.Equal(new[] { "BSP Error" }, Captions);
-            Assert.Null(bsp._Lightmaps);
+            Start(new SettingsStruct());
+            Menu(Level, "File", "Open BSP");
+            string cut = LevelFiles.Write(Tags, "levels\\cut.scenario_structure_bsp", LevelFiles.Level(false).Take(2000).ToArray());
+            Menu(cut, "File", "Open BSP");
+            Assert.Equal(new[] { "Invalid Shaders", "BSP Error" }, Captions);
+            Assert.Empty(Application.OpenForms.OfType<ProgressForm>());
+            Assert.True(Form.Enabled && Control<Button>("Convert Model").Enabled);
+            Assert.NotNull(Control<Label>("Current BSP: test"));
+            Assert.Equal(2, Control<TreeView>(null).Nodes.Count);
         }
 
         [Fact]
