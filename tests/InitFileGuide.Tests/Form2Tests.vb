@@ -47,4 +47,21 @@ Public Class Form2Tests
         Dim italian = Topics("Italiano")
         Assert.All(Topics(""), Sub(text) Assert.Equal(italian(5), text))
     End Sub
+
+    ' A start with no argument on a fresh home (no stored settings): the topics are read in the
+    ' default language, and what is saved on closing gives the next start the same language.
+    <Fact>
+    Public Sub TheLanguageInForce_IsKeptForTheNextStart()
+        Dim home = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
+        For Each stored In IO.Directory.GetDirectories(home, "InitFileGuide.Tests_*", IO.SearchOption.AllDirectories)
+            IO.Directory.Delete(stored, True)
+        Next
+        MySettings.Default.Reload()
+        GetType(MyApplication).GetMethod("OnStartup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(MyProject.Application,
+            {New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({}))})
+        Guide.Button1.PerformClick()
+        MySettings.Default.Save()
+        MySettings.Default.Reload()
+        Assert.Equal("Italiano", MySettings.Default.Lingua)
+    End Sub
 End Class
