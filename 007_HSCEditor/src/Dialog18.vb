@@ -32,13 +32,13 @@ Public Class Dialog18
         If ComboBox1.Text = "Navpoints" Then
             Dialog22.Show()
         End If
-        ' No template chosen clears the document.
+        ' No template chosen clears the document, once Dialog20 is confirmed.
         If ComboBox1.Text = "" Then
-            Form1.TextBox1.Text = ""
+            Dialog20.Show()
         End If
-        ' Checked last, so an unchecked box empties the text whatever the branches above did.
+        ' Checked last, so an unchecked box offers to empty the text whatever the branches above did.
         If CheckBox1.CheckState = CheckState.Unchecked Then
-            Form1.TextBox1.Text = ""
+            Dialog20.Show()
         End If
         Me.Close()
     End Sub

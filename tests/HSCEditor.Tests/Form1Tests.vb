@@ -220,8 +220,15 @@ Public Class Form1Tests
             "(script continuous spawn_vehicles" & vbLf & "(if (= (unit_get_health Vehicle1) 0)" & vbLf & "(begin" & vbLf & "(sleep 300)" & vbLf & "(object_create_anew Vehicle1)" & vbLf & ")" & vbLf & ")" & vbLf & ")",
             "(script startup spawn_objects" & vbLf & "(begin" & vbLf & "(object_create Object1)" & vbLf & ")" & vbLf & ")"}), Script())
 
+        ' No template: Dialog20 asks first, and only Continue clears the document.
+        Dim text = Editor.TextBox1.Text
         Editor.NewToolStripButton.PerformClick()
         MyProject.Forms.Dialog18.OK_Button.PerformClick()
+        MyProject.Forms.Dialog20.Cancel_Button.PerformClick()
+        Assert.Equal(text, Editor.TextBox1.Text)
+        Editor.NewToolStripButton.PerformClick()
+        MyProject.Forms.Dialog18.OK_Button.PerformClick()
+        MyProject.Forms.Dialog20.OK_Button.PerformClick()
         Assert.Equal("", Editor.TextBox1.Text)
     End Sub
 
@@ -280,8 +287,14 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub Exit_ClosesTheEditor()
+    Public Sub Exit_AsksFirst_ThenClosesTheEditor()
+        Editor.TextBox1.Text = "(unsaved)"
         Editor.ExitToolStripMenuItem1.PerformClick()
+        MyProject.Forms.Dialog19.Cancel_Button.PerformClick()
+        Assert.False(Editor.IsDisposed)
+        Assert.Equal("(unsaved)", Editor.TextBox1.Text)
+        Editor.ExitToolStripMenuItem1.PerformClick()
+        MyProject.Forms.Dialog19.OK_Button.PerformClick()
         Assert.True(Editor.IsDisposed)
     End Sub
 End Class
