@@ -105,14 +105,14 @@ namespace TD.SandBar
 
 		/// <summary>
 		/// Shows the items at point (client coordinates of control) and returns once the menu is
-		/// closed: the item chosen, or null. Choosing an item raises its Activate.
+		/// closed: the item chosen, or null. Its Activate is raised once the menu has closed.
 		/// </summary>
 		internal MenuButtonItem ShowMenu(Control control, IPopupMenuHost host, Point point)
 		{
-			MenuButtonItem chosen = null;
+			ToolbarItemBase chosen = null;
 			using (ContextMenuStrip strip = new ContextMenuStrip())
 			{
-				Fill(strip.Items, this, delegate(MenuButtonItem item) { chosen = item; });
+				Fill(strip.Items, this, delegate(ToolbarItemBase item) { chosen = item; });
 				MenuBarItem windowMenu = this as MenuBarItem;
 				Form form = control.FindForm();
 				if (windowMenu != null && windowMenu.MdiWindowList && form != null && form.MdiChildren.Length > 0)
@@ -137,12 +137,13 @@ namespace TD.SandBar
 					Thread.Sleep(10);
 				}
 			}
-			return chosen;
+			if (chosen != null) chosen.OnActivate();
+			return chosen as MenuButtonItem;
 		}
 
 		/// <summary>Raises the menu's BeforePopup, then lists its items; a submenu is listed again each
 		/// time it opens.</summary>
-		static void Fill(ToolStripItemCollection target, MenuItemBase menu, Action<MenuButtonItem> choose)
+		static void Fill(ToolStripItemCollection target, MenuItemBase menu, Action<ToolbarItemBase> choose)
 		{
 			if (menu.BeforePopup != null) menu.BeforePopup(menu, new MenuPopupEventArgs());
 			target.Clear();
@@ -161,11 +162,7 @@ namespace TD.SandBar
 				}
 				else
 				{
-					entry.Click += delegate
-					{
-						choose(item as MenuButtonItem);
-						item.OnActivate();
-					};
+					entry.Click += delegate { choose(item); };
 				}
 				target.Add(entry);
 			}
