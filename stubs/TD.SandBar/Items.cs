@@ -131,14 +131,53 @@ namespace TD.SandBar
 				control.Capture = true;
 				control.Capture = false;
 				strip.Show(control, point, host != null && host.RightToLeft ? ToolStripDropDownDirection.BelowLeft : ToolStripDropDownDirection.BelowRight);
-				while (strip.Visible)
+				MenuCloser closer = new MenuCloser(strip);
+				Application.AddMessageFilter(closer);
+				// Till the button is up as well: the up of a click that closed the menu is taken too.
+				while (strip.Visible || Control.MouseButtons != MouseButtons.None)
 				{
 					Application.DoEvents();
 					Thread.Sleep(10);
 				}
+				Application.RemoveMessageFilter(closer);
 			}
 			if (chosen != null) chosen.OnActivate();
 			return chosen as MenuButtonItem;
+		}
+
+		/// <summary>Under Mono's DoEvents an open menu leaves Escape and clicks outside it to the windows
+		/// beneath. Here Escape closes the innermost open drop-down, and a click outside closes them all
+		/// and goes no further.</summary>
+		class MenuCloser : IMessageFilter
+		{
+			readonly ToolStripDropDown strip;
+
+			public MenuCloser(ToolStripDropDown strip) { this.strip = strip; }
+
+			public bool PreFilterMessage(ref Message m)
+			{
+				// WM_KEYDOWN; the button messages from WM_LBUTTONDOWN to WM_MBUTTONDBLCLK.
+				bool escape = m.Msg == 0x100 && (int)m.WParam == (int)Keys.Escape;
+				bool outside = m.Msg >= 0x201 && m.Msg <= 0x209 && !(Control.FromHandle(m.HWnd) is ToolStripDropDown);
+				// A button let go outside (say, of the click that opened the menu) is taken but closes nothing.
+				bool pressed = m.Msg != 0x202 && m.Msg != 0x205 && m.Msg != 0x208;
+				// Given Escape as Mono's run loop gives it a key, a drop-down closes and lets go of the
+				// keyboard (Close leaves Mono's keyboard capture on it).
+				Message key = Message.Create(IntPtr.Zero, 0x100, (IntPtr)(int)Keys.Escape, IntPtr.Zero);
+				if (escape) Innermost(strip).PreProcessMessage(ref key);
+				while (outside && pressed && strip.Visible && Innermost(strip).PreProcessMessage(ref key)) { }
+				return escape || outside;
+			}
+
+			static ToolStripDropDown Innermost(ToolStripDropDown menu)
+			{
+				foreach (ToolStripItem item in menu.Items)
+				{
+					ToolStripMenuItem entry = item as ToolStripMenuItem;
+					if (entry != null && entry.HasDropDownItems && entry.DropDown.Visible) return Innermost(entry.DropDown);
+				}
+				return menu;
+			}
 		}
 
 		/// <summary>Raises the menu's BeforePopup, then lists its items; a submenu is listed again each

@@ -357,6 +357,33 @@ Public Class MainFormTests
         End Using
     End Sub
 
+    ''' <summary>Gives the X display a user's clicks and keys ("sleep" between them) while the program runs.</summary>
+    Private Sub UserDoes(ByVal steps As String)
+        Using xdotool As Process = Process.Start("xdotool", steps)
+            Do Until xdotool.HasExited
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesMenuClosesOnEscapeOrAClickOutsideAndOpensTheMapChosen()
+        If RanAsProgram(Me) Then Return
+        Start()
+        Globals.AddRecentFile(MakeMap("first"))
+        ' The menu opens at the right edge of the task pane's Recent Files button, the map its first item.
+        Dim button As Point = Main.OwnerButton13.PointToScreen(New Point(5, 5))
+        Dim click = Function(p As Point) String.Format("mousemove {0} {1} click 1 sleep 1 ", p.X, p.Y)
+        Dim item As String = click(button + New Size(Main.OwnerButton13.Width + 20, 0))
+        UserDoes(click(button) & "key Escape sleep 1 " & item)
+        Assert.Empty(Lists())
+        UserDoes(click(button) & click(Main.textBox1.PointToScreen(New Point(5, 5))) & item)
+        Assert.Empty(Lists())
+        UserDoes(click(button) & item)
+        Assert.Single(Lists())
+    End Sub
+
     <Fact>
     Public Sub RecentFilesKeepTheLatestFirstOnceEachAndAreSavedWithTheSettings()
         If RanAsProgram(Me) Then Return
