@@ -18,7 +18,6 @@ Public Class ExampleForm
     Inherits Form
 
     Private Editor As New StructDraw
-    Private Popup As New PopupForm
     Private Status As New Label
 
     Public Sub New()
@@ -63,7 +62,6 @@ Public Class ExampleForm
         Controls.Add(bar)
         Controls.Add(pane)
         Controls.Add(grip)
-        Popup.ActivateForm = Me
     End Sub
 
     ''' <summary>OfficePanel with an OwnerButton that toggles Pressed, an XPTextBox and a button that
@@ -85,7 +83,12 @@ Public Class ExampleForm
         box.Text = "XPTextBox"
         office.Controls.Add(toggle)
         office.Controls.Add(box)
-        office.Controls.Add(Button("Show popup", 10, Sub() Popup.ShowAtBottom()))
+        ' A new popup each time, as 006 shows its own: closing one disposes it.
+        office.Controls.Add(Button("Show popup", 10, Sub()
+                                                         Dim popup As New PopupForm
+                                                         popup.ActivateForm = Me
+                                                         popup.ShowAtBottom()
+                                                     End Sub))
         office.Controls(2).Top = 108
         page.Controls.Add(office)
         Return page
