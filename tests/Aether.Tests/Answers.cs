@@ -78,18 +78,36 @@ namespace Aether.Tests
         }
 
         /// <summary>
-        /// A file dialog: types the name and accepts.
+        /// A file dialog: types the name and accepts, once the dialog has drawn the thumbnails of the
+        /// images in its folder for two ticks (Mono's dialog hangs when closed while its thumbnail
+        /// thread waits for the window).
         /// </summary>
         public static Func<Form, bool> Choose(string name)
         {
+            int drawnTicks = 0;
             return f =>
             {
                 ComboBox box = All(f).OfType<ComboBox>().FirstOrDefault(b => b.GetType() == typeof(ComboBox) && !b.Text.EndsWith(")"));
                 if (box == null) return false;
+                drawnTicks = ThumbnailsDrawn(f) ? drawnTicks + 1 : 0;
+                if (drawnTicks < 2) return false;
                 box.Text = name;
                 f.BeginInvoke(new MethodInvoker(((Button)f.AcceptButton).PerformClick));
                 return true;
             };
+        }
+
+        static bool ThumbnailsDrawn(Form dialog)
+        {
+            foreach (ListViewItem item in All(dialog).OfType<ListView>().SelectMany(v => v.Items.Cast<ListViewItem>()))
+            {
+                object entry = item.GetType().GetProperty("FSEntry", BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).GetValue(item);
+                Type type = entry.GetType();
+                if ((bool)type.GetMethod("IsImageFile", BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).Invoke(entry, null)
+                    && type.GetProperty("Image", BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance).GetValue(entry) == null)
+                    return false;
+            }
+            return true;
         }
 
         /// <summary>
