@@ -59,6 +59,10 @@ Partial Public Class Form1
         Form2.Show()
     End Sub
 
+    Private Sub PrintToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItem1.Click
+        PrintDocument1.Print()
+    End Sub
+
     Private Sub SearchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchToolStripMenuItem.Click
         Dialog2.Show()
     End Sub

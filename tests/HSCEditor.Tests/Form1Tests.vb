@@ -73,6 +73,27 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Print_SendsTheScriptToTheDefaultPrinter()
+        ' The default printer, cups-pdf, writes each job as a PDF into PDF/ in the home that /etc/passwd gives the user.
+        Dim pdfs = Path.Combine(IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5), "PDF")
+        Dim before = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs), {})
+        Editor.TextBox1.Text = "(script startup intro" & vbLf & "(game_save))"
+        Editor.PrintToolStripMenuItem1.PerformClick()
+        Dim page = ""
+        For i = 1 To 300
+            For Each pdf In If(Directory.Exists(pdfs), Directory.GetFiles(pdfs), {}).Except(before)
+                Dim gs = Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                page = gs.StandardOutput.ReadToEnd()
+                gs.WaitForExit()
+            Next
+            If page.Contains("(game_save))") Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Contains("(script startup intro", page)
+        Assert.Contains("(game_save))", page)
+    End Sub
+
+    <Fact>
     Public Sub Search_SelectsEachMatchInTurn_ThenSaysNotFound()
         Editor.TextBox1.Text = "(sleep 30)(sleep 60)"
         Editor.TextBox1.Select(0, 0)
