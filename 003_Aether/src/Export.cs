@@ -423,8 +423,9 @@ namespace Aether
 
             if (Settings.SettingsManager.settings.exportBspMesh)
             {
+                string bspObjPath = this.Folder + this.BspFileName;
                 Thread BspObjThread = new Thread(delegate() { 
-                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(this.Folder + this.BspFileName, ProjectClass.Project_BSP.ExportType.TexturedMesh); 
+                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(bspObjPath, ProjectClass.Project_BSP.ExportType.TexturedMesh); 
                 });
                 // Background threads do not keep the process alive if the application exits
                 // mid-export.
@@ -442,8 +443,9 @@ namespace Aether
 
             if (Settings.SettingsManager.settings.exportLightmapMesh)
             {
+                string litObjPath = this.Folder + this.LitObjFileName;
                 Thread LightmapObjThread = new Thread(delegate() { 
-                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(this.Folder + this.LitObjFileName, ProjectClass.Project_BSP.ExportType.LightmapMesh); 
+                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(litObjPath, ProjectClass.Project_BSP.ExportType.LightmapMesh); 
                 });
                 LightmapObjThread.IsBackground = true;
                 LightmapObjThread.Start();
@@ -457,8 +459,9 @@ namespace Aether
 
             if (Settings.SettingsManager.settings.exportPortalsMesh)
             {
+                string portalsObjPath = this.Folder + this.PortalsObjFileName;
                 Thread PortalsObjThread = new Thread(delegate() { 
-                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(this.Folder + this.PortalsObjFileName, ProjectClass.Project_BSP.ExportType.Portals); 
+                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(portalsObjPath, ProjectClass.Project_BSP.ExportType.Portals); 
                 });
                 PortalsObjThread.IsBackground = true;
                 PortalsObjThread.Start();
@@ -472,8 +475,9 @@ namespace Aether
 
             if (Settings.SettingsManager.settings.exportFogPlanesMesh)
             {
+                string fogPlanesObjPath = this.Folder + this.FogPlanesObjFileName;
                 Thread FogPlanesObjThread = new Thread(delegate() { 
-                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(this.Folder + this.FogPlanesObjFileName, ProjectClass.Project_BSP.ExportType.FogPlanes); 
+                    new ProjectClass.Project_BSP(CurrentProject.Project.bsps[bspIndex] as ProjectClass.ProjectTag.project_bsp).SaveOBJ(fogPlanesObjPath, ProjectClass.Project_BSP.ExportType.FogPlanes); 
                 });
                 FogPlanesObjThread.IsBackground = true;
                 FogPlanesObjThread.Start();
