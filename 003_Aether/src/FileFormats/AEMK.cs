@@ -117,7 +117,7 @@ namespace Aether.FileFormats
 
         public void Save(string SaveFile)
         {
-            StreamWriter SW = new StreamWriter(File.OpenWrite(SaveFile));
+            StreamWriter SW = new StreamWriter(File.Create(SaveFile));
             SW.AutoFlush = true;
 
             foreach (aemk_Comment comm in StartComments)
