@@ -134,6 +134,15 @@ namespace Aether.Tests
 
                 // A BSP that is missing, or cut short, is reported and dropped from the project.
                 string scenario = hek.Scenario();
+
+                // A scenario outside the hek folder has no tag path, so it is reported too.
+                string outside = Path.GetTempFileName();
+                File.Copy(scenario, outside, true);
+                new Project(outside);
+                File.Delete(outside);
+                Assert.True(ErrorHandler.ErrorsHaveOccured);
+                ErrorHandler.ClearErrors();
+
                 File.Delete(hek.Path_("tags\\levels\\test\\test_b.scenario_structure_bsp"));
                 using (FileStream bsp = File.OpenWrite(hek.Path_("tags\\levels\\test\\test_a.scenario_structure_bsp")))
                     bsp.SetLength(800);

@@ -66,10 +66,16 @@ namespace Aether.ProjectClass
                     {
                         read.Close();
                     }
+                    if (!Scenario.StartsWith(hekFolder, StringComparison.OrdinalIgnoreCase))
+                    {
+                        ErrorHandler.AddError(new ErrorHandler.ErrorClass("Invalid Location", System.IO.Path.GetFileName(Scenario) + " is not inside the editor folder", "New Project Aborted"));
+                        Clear();
+                        return;
+                    }
                     Header.FieldValue = "AetherProject";
                     // Scenario must begin with hekFolder. For example, hekFolder "C:\HEK\" and
-                    // "C:\HEK\tags\levels\a.scenario" give "tags\levels\a". A path shorter than
-                    // hekFolder makes Substring throw, and this line is outside the try above.
+                    // "C:\HEK\tags\levels\a.scenario" give "tags\levels\a". A path outside
+                    // hekFolder is reported above and the project is aborted.
                     // Tag paths are written with '\' whatever separator the system's paths use.
                     scenarioTag.FieldValue = new TagInterfaceV2.TagReference(Aether.TagDefinitions.TagGroups.scnr.Tag, Scenario.Substring(hekFolder.Length).Replace(".scenario", "").Replace('/', '\\') ).FieldValue;
                     //Scenery
