@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Windows.Forms;
 using BSP_Tag_Converter_V2_5.Properties;
@@ -257,16 +258,16 @@ namespace BSP_Tag_Converter_V2_5
                 }
                 foreach (VertexGeo Geo in Sect.Vertex_Geometric)
                 {
-                    SW.WriteLine("v " + Geo.X + " " + Geo.Y + " " + Geo.Z);
+                    SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "v {0} {1} {2}", Geo.X, Geo.Y, Geo.Z));
                     Cols++;
                 }
                 foreach (VertexNorm Norm in Sect.Vertex_Normals)
                 {
-                    SW.WriteLine("vn " + Norm.X + " " + Norm.Y + " " + Norm.Z);
+                    SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "vn {0} {1} {2}", Norm.X, Norm.Y, Norm.Z));
                 }
                 foreach (VertexTex Tex in Sect.Vertex_Texture_Coords)
                 {
-                    SW.WriteLine("vt " + Tex.U + " " + Tex.V + " " + 0);
+                    SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "vt {0} {1} {2}", Tex.U, Tex.V, 0));
                 }
                 SW.WriteLine("");
                 SW.WriteLine("usemtl \"" + Sect.Material + "\"");
@@ -312,7 +313,7 @@ namespace BSP_Tag_Converter_V2_5
                     Cols = 0;
                     foreach (VertexGeo Geo in Sect.Vertex_Geometric)
                     {
-                        SW.WriteLine("v " + Geo.X + " " + Geo.Y + " " + Geo.Z);
+                        SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "v {0} {1} {2}", Geo.X, Geo.Y, Geo.Z));
                         Cols++;
                     }
                     SW.WriteLine("");
@@ -353,7 +354,7 @@ namespace BSP_Tag_Converter_V2_5
                     Cols = 0;
                     foreach (VertexGeo Geo in Sect.Vertex_Geometric)
                     {
-                        SW.WriteLine("v " + Geo.X + " " + Geo.Y + " " + Geo.Z);
+                        SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "v {0} {1} {2}", Geo.X, Geo.Y, Geo.Z));
                         Cols++;
                     }
                     // No usemtl line is written here. Under OBJ rules these faces take whichever
@@ -404,8 +405,8 @@ namespace BSP_Tag_Converter_V2_5
                         PF.CurrentProgBar.PerformStep();
 
                         SW.WriteLine(Marker.Name);
-                        SW.WriteLine(Marker.Px + "\t" + Marker.Py + "\t" + Marker.Pz);
-                        SW.WriteLine(Marker.Rx + "\t" + Marker.Ry + "\t" + Marker.Rz + "\t" + Marker.Rw);
+                        SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "{0}\t{1}\t{2}", Marker.Px, Marker.Py, Marker.Pz));
+                        SW.WriteLine(string.Format(CultureInfo.InvariantCulture, "{0}\t{1}\t{2}\t{3}", Marker.Rx, Marker.Ry, Marker.Rz, Marker.Rw));
                     }
                     SW.Close();
                 }
