@@ -498,9 +498,9 @@ namespace BSP_Tag_Converter_V2_5
                 }
             }
 
-            // Shifts the base past the four-stage path strings, so the two-stage elements are
-            // located from there.
-            mapblocksize += ms_pos;
+            // Shifts the base past the four-stage elements and path strings, so the two-stage
+            // elements are located from there.
+            mapblocksize += ms_pos + (Block_Four_Count * 220);
 
 
             //Two Stage

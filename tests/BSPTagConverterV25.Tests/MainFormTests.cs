@@ -299,6 +299,19 @@ namespace BSP_Tag_Converter_V2_5.Tests
             ShaderBase c = shader("e.shader_transparent_chicago", chicago);
             Assert.Equal(new[] { "first", "second" }, c.Shader_Transparent_Chicago.Maps);
             Assert.Equal("first", c.MainDiffuse);
+
+            // Chicago extended: base map path at 184, the four-stage elements and their paths,
+            // then the two-stage elements and theirs.
+            byte[] extended = LevelFiles.Shader(184, 128, "base");
+            Array.Resize(ref extended, 189 + 220);
+            extended[151] = 1;
+            extended[163] = 1;
+            extended[189 + 116 + 3] = 4;
+            extended = extended.Concat(System.Text.Encoding.ASCII.GetBytes("four\0")).Concat(new byte[220]).Concat(System.Text.Encoding.ASCII.GetBytes("two\0")).ToArray();
+            extended[414 + 116 + 3] = 3;
+            ShaderBase x = shader("f.shader_transparent_chicago_extended", extended);
+            Assert.Equal(new[] { "four" }, x.Shader_Transparent_Chicago_Extended.FourStageMaps);
+            Assert.Equal(new[] { "two" }, x.Shader_Transparent_Chicago_Extended.TwoStageMaps);
         }
 
         [Fact]
