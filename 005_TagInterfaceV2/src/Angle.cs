@@ -23,6 +23,8 @@ namespace TagInterfaceV2
 
         public override bool Equals(object obj)
         {
+            Angle other = obj as Angle;
+            if (other != null) return (Value.Equals(other.Value));
             return (Value.Equals(obj));
         }
         public override int GetHashCode()
