@@ -65,7 +65,11 @@ namespace TagInterfaceV2
                 else if (this[i] is Color)
                     value.Add(new Color());
                 else if (this[i] is Data)
-                    value.Add(new Data(parentField, (this[i] as Data).Type));
+                {
+                    Data data = new Data(parentField, (this[i] as Data).Type);
+                    value.Add(data);
+                    data.ParentField = parentField;
+                }
                 else if (this[i] is Enum)
                     value.Add(new Enum((this[i] as Enum).Type));
                 else if (this[i] is Flags)
