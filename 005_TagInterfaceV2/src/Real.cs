@@ -18,7 +18,7 @@ namespace TagInterfaceV2
         public Real(float value) { Value = value; }
         public Real(Real value) : this(value.Value) { }
 
-        public override bool Equals(object obj) { return (Value.Equals(obj)); }
+        public override bool Equals(object obj) { return (obj is Real ? Value.Equals(((Real)obj).Value) : Value.Equals(obj)); }
         public override int GetHashCode() { return (Value.GetHashCode()); }
         public override string ToString() { return Value.ToString(); }
         public override object Clone() { return new Real(this); }
