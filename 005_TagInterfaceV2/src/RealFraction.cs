@@ -19,7 +19,7 @@ namespace TagInterfaceV2
         public RealFraction(float value) { Value = value; }
         public RealFraction(RealFraction value) : this(value.Value) { }
 
-        public override bool Equals(object obj) { return (Value.Equals(obj)); }
+        public override bool Equals(object obj) { return (obj is RealFraction ? Value.Equals(((RealFraction)obj).Value) : Value.Equals(obj)); }
         public override int GetHashCode() { return (Value.GetHashCode()); }
         public override string ToString() { return Value.ToString(); }
         public override object Clone() { return new RealFraction(this); }
