@@ -47,7 +47,7 @@ namespace TagInterfaceV2
 
         internal override void Save(EndianWriter output)
         {
-            output.Write(Data);
+            output.Write(Data ?? new byte[Value]);
         }
 
         /// <summary>
