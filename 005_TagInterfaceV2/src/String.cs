@@ -51,7 +51,7 @@ namespace TagInterfaceV2
 
         public override bool Equals(object obj)
         {
-            return Value.Equals(obj);
+            return Value.Equals(obj is String ? ((String)obj).Value : obj);
         }
 
         public override int GetHashCode()
