@@ -39,6 +39,7 @@ namespace QUAVEFEN.SandBar
 			// CacheText keeps Text in the control instead of reading it back from the window
 			// handle.
 			SetStyle(ControlStyles.CacheText, true);
+			this.Text = text;
 		}
 
 		public TaskPage() : this(null)
