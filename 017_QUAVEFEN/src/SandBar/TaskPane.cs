@@ -297,7 +297,7 @@ namespace QUAVEFEN.SandBar
 			dropButtonRect.Y		= bounds.Y + (bounds.Height - dropButtonRect.Height) / 2;
 			dropButtonRect.Width	= bounds.Right - 20 - dropButtonRect.X;
 
-			if (ClientPanel == null || !e.ClipRectangle.IntersectsWith(dropButtonRect)) {
+			if (TaskPaneClientPanel == null || !e.ClipRectangle.IntersectsWith(dropButtonRect)) {
 				base.OnPaint(e);
 				return;
 			}
