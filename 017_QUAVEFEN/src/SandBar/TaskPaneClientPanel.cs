@@ -486,6 +486,8 @@ namespace QUAVEFEN.SandBar
 						owner.SelectedPage = this[Math.Min(index, this.Count - 1)];
 					else
 						owner.SelectedPage = null;
+
+					owner.ClearHistory();
 				}
 			}
 
@@ -634,6 +636,8 @@ namespace QUAVEFEN.SandBar
 				{
 					removeVerb = new DesignerVerb("Remove TaskPage", new EventHandler(Verb_RemoveTaskPage));
 					verbs = new DesignerVerbCollection();
+					verbs.Add(new DesignerVerb("Add TaskPage", new EventHandler(Verb_AddTaskPage)));
+					verbs.Add(removeVerb);
 					verbs.Add(new DesignerVerb("Edit TaskPages", new EventHandler(Verb_EditTaskPaneItems)));
 				}
 				// The remove verb's Enabled state is refreshed each time the verbs are read.
@@ -809,7 +813,7 @@ namespace QUAVEFEN.SandBar
 			PropertyDescriptor controlsProp = TypeDescriptor.GetProperties(Component)["Controls"];
 
 			if (controlsProp != null)
-				RaiseComponentChanging(controlsProp);
+				RaiseComponentChanged(controlsProp, null, null);
 
 			CheckRemoveVerbStatus();
 		}
