@@ -81,6 +81,7 @@ namespace QUAVEFEN {
 				LastIndex = index;
 			}
 
+			base.OnMouseMove(e);
 		}
 
 	}
