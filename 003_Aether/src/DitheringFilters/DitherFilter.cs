@@ -17,8 +17,8 @@ namespace Aether.DitheringFilters
 
         /// <summary>
         /// Channels are read as 0xRRGGBB. Bits above 24 in either value are ignored and come out as
-        /// zero. The clamp tests use the full error, but only the scaled share is added. For
-        /// example, pixel red 200 with error 60 at 7/16 gives 255, not 226.
+        /// zero. The clamp tests use the same scaled share that is added. For example, pixel red
+        /// 200 with error 60 at 7/16 gives 226.
         /// </summary>
         public uint AddError(uint error, uint pixel, int multiplier, int divider)
         {
@@ -31,22 +31,22 @@ namespace Aether.DitheringFilters
             byte p_BLU = (byte)((pixel & 0x0000FF));
 
             // Both operands are unsigned, so the sum is only 0 when both channels are 0. The
-            // scaled error never exceeds the full error, so the byte add below cannot wrap.
-            if (p_RED + e_RED > 255)
+            // clamp tests the scaled error, so the byte add below cannot wrap.
+            if (p_RED + e_RED * multiplier / divider > 255)
                 p_RED = 255;
             else if (p_RED + e_RED <= 0)
                 p_RED = 0;
             else
                 p_RED += (byte)(e_RED * multiplier / divider);
             
-            if (p_GRN + e_GRN > 255)
+            if (p_GRN + e_GRN * multiplier / divider > 255)
                 p_GRN = 255;
             else if (p_GRN + e_GRN <= 0)
                 p_GRN = 0;
             else
                 p_GRN += (byte)(e_GRN * multiplier / divider);
             
-            if (p_BLU + e_BLU > 255)
+            if (p_BLU + e_BLU * multiplier / divider > 255)
                 p_BLU = 255;
             else if (p_BLU + e_BLU < 0)
                 p_BLU = 0;
