@@ -72,6 +72,10 @@ Public Class MainWindow
             MsgBox("You cannot Import maps while Halo is running!", MsgBoxStyle.Critical, Me.Text)
             Exit Sub
         End If
+        If Importer.IsBusy Then
+            MsgBox("Maps are still being imported, please wait.", MsgBoxStyle.Exclamation, Me.Text)
+            Exit Sub
+        End If
 
         Dim opPar As New OpenFileDialog
         With opPar
@@ -109,11 +113,12 @@ Public Class MainWindow
             Dim fName = My.Computer.FileSystem.GetFileInfo(File).Name
             Try
                 ' File.Move will not overwrite, so a map whose name already exists in maps stays
-                ' where it is. The failure is swallowed and progress is still reported, so the
-                ' count still reaches Maximum.
+                ' where it is. The failure is shown for that file and progress is still reported,
+                ' so the count still reaches Maximum.
                 IO.File.Move(File, HaloCE_Maps_AC & fName)
             Catch ex As Exception
                 'Du hast no nicht funktioniert, lol
+                MsgBox(fName & ": " & ex.Message, MsgBoxStyle.Exclamation, "HaloCE Maps Manager")
             End Try
             I = I + 1
             ' Reporting after every file, including failed ones, is what lets the final report
