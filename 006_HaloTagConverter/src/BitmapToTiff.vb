@@ -23,9 +23,14 @@ Partial Public Class BitmapToTiff
         Dim ms As New MemoryStream(bytes)
         Dim izis As New InflaterInputStream(ms)
         Try
-            izis.Flush()
-            izis.Seek(0, SeekOrigin.Begin)
-            RetArray = ms.GetBuffer
+            Dim outMs As New MemoryStream()
+            Dim buf(4095) As Byte
+            Dim n As Integer = izis.Read(buf, 0, buf.Length)
+            Do While n > 0
+                outMs.Write(buf, 0, n)
+                n = izis.Read(buf, 0, buf.Length)
+            Loop
+            RetArray = outMs.ToArray()
 
         Catch ex As Exception
             Throw ex
@@ -40,35 +45,39 @@ Partial Public Class BitmapToTiff
     Private Sub Button3Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ownerButton1.Click
         Dim fs As New System.IO.FileStream(textBox1.Text, System.IO.FileMode.Open)
         Dim br As New BinaryReader(fs)
-        Dim bw As New BinaryWriter(New System.IO.FileStream(textBox2.Text, System.IO.FileMode.Create))
-        fs.Seek(36, SeekOrigin.Begin)
-        ' Extraction runs only when the four bytes at offset 36 match the expected signature.
-        If br.ReadByte() = &H62 And br.ReadByte() = &H69 And br.ReadByte() = &H74 And br.ReadByte() = &H6D Then
-            fs.Seek(92, SeekOrigin.Begin)
-            Dim sSize As String = ""
+        Dim bw As BinaryWriter = Nothing
+        Try
+            fs.Seek(36, SeekOrigin.Begin)
+            ' Extraction runs only when the four bytes at offset 36 match the expected signature.
+            If br.ReadByte() = &H62 And br.ReadByte() = &H69 And br.ReadByte() = &H74 And br.ReadByte() = &H6D Then
+                bw = New BinaryWriter(New System.IO.FileStream(textBox2.Text, System.IO.FileMode.Create))
+                fs.Seek(92, SeekOrigin.Begin)
+                Dim sSize As String = ""
 
-            ' Reads the payload size as a big-endian value, padding each byte to two hex digits.
-            ' Bytes 00 01 02 0A give "0001020A" = 66058. Without the padding, a byte below 16
-            ' would shift the following digits.
-            For b As Integer = 0 To 3
-                Dim c As Byte = br.ReadByte
-                sSize &= IIf(Len(Hex(c)) = 1, "0" & Hex(c), Hex(c))
+                ' Reads the payload size as a big-endian value, padding each byte to two hex digits.
+                ' Bytes 00 01 02 0A give "0001020A" = 66058. Without the padding, a byte below 16
+                ' would shift the following digits.
+                For b As Integer = 0 To 3
+                    Dim c As Byte = br.ReadByte
+                    sSize &= IIf(Len(Hex(c)) = 1, "0" & Hex(c), Hex(c))
 
-            Next
+                Next
 
-            Dim iSize As Integer = Convert.ToInt32(sSize, 16)
-            ' The payload starts at offset 172 and is copied as is.
-            fs.Seek(172, SeekOrigin.Begin)
-            Dim icon(iSize - 1) As Byte
-            br.Read(icon, 0, iSize)
+                Dim iSize As Integer = Convert.ToInt32(sSize, 16)
+                ' The payload starts at offset 172 and is copied as is.
+                fs.Seek(172, SeekOrigin.Begin)
+                Dim icon(iSize - 1) As Byte
+                br.Read(icon, 0, iSize)
 
-            For i As Integer = 0 To UBound(icon)
-                bw.Write(icon(i))
-            Next
+                For i As Integer = 0 To UBound(icon)
+                    bw.Write(icon(i))
+                Next
 
-        End If
-        br.Close()
-        bw.Close()
+            End If
+        Finally
+            br.Close()
+            If bw IsNot Nothing Then bw.Close()
+        End Try
 
     End Sub
 

@@ -261,6 +261,11 @@ Public Class MainFormTests
         util.textBox2.Text = output
         util.ownerButton1.PerformClick()
         Assert.Equal(New Byte() {1, 2, 3, 4, 5, 6, 7, 8}, File.ReadAllBytes(output))
+
+        ' A file without the bitmap signature extracts nothing and leaves the output file as it was.
+        File.WriteAllBytes(input, New Byte(179) {})
+        util.ownerButton1.PerformClick()
+        Assert.Equal(New Byte() {1, 2, 3, 4, 5, 6, 7, 8}, File.ReadAllBytes(output))
     End Sub
 
     <Fact>
