@@ -57,6 +57,10 @@ Partial Public Class MainForm
 
                         ' The status bar hosts the progress bar of the current editor. Each
                         ' selection replaces pBar with the new editor's bar.
+                        If Not pBar Is Nothing Then
+                            RemoveHandler pBar.VisibleChanged, AddressOf OnPbarVisible
+                            Me.XpStatusPanel1.Controls.Remove(pBar)
+                        End If
                         pBar = mGUI.ProgressBar
 
                         Me.XpStatusPanel1.Controls.Add(pBar)
