@@ -125,6 +125,7 @@ Partial Public Class MainForm
             r.Location = New Point(r.Left + 1, r.Top + 1)
             r.Width -= 1 : r.Height -= 1
             E.Graphics.FillRectangle(backPen, r)
+            backPen.Dispose()
         Else
             E.Graphics.FillRectangle(SystemBrushes.Window, E.Bounds)
         End If
@@ -143,6 +144,7 @@ Partial Public Class MainForm
         If imagestream IsNot Nothing Then
             image = Bitmap.FromStream(imagestream)
             E.Graphics.DrawImage(image, E.Bounds.X + 3, E.Bounds.Y + 3, image.Width, image.Height)
+            image.Dispose()
             imagestream.Close()
         End If
 
@@ -154,6 +156,7 @@ Partial Public Class MainForm
                 ' The recursive icon sits 16 px right of the status icon. The text starts at 32
                 ' px, past both icon slots.
                 E.Graphics.DrawImage(image, E.Bounds.X + 3 + 16, E.Bounds.Y + 3, image.Width, image.Height)
+                image.Dispose()
                 imagestream.Close()
             End If
         End If
