@@ -53,6 +53,7 @@ Public Class Options
         Else
             ' The registry value comes back as an Object and is joined to the subfolder name.
             textBox1.Text = mReg.GetValue("EXE Path") + "\Tags"
+            mReg.Close()
         End If
 
         mReg = Registry.LocalMachine
@@ -64,6 +65,7 @@ Public Class Options
             Exit Sub
         Else
             textBox2.Text = mReg.GetValue("EXE Path") + "\Maps"
+            mReg.Close()
         End If
         If IO.Directory.Exists(textBox1.Text) = False Then
             MsgBox("Warning: The directory '" & textBox1.Text & _
