@@ -44,6 +44,7 @@ Public Class OfficePanel
             Dim bgRect As New Rectangle(0, Me.Height - 60, Me.Width, 60)
             Dim bgBrush As New System.Drawing.Drawing2D.LinearGradientBrush(bgRect, CType(renderer, TD.SandBar.Office2003Renderer).ContainerBarBackgroundColor1, CType(renderer, TD.SandBar.Office2003Renderer).BackgroundGradientColor1, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
             g.FillRectangle(bgBrush, bgRect)
+            bgBrush.Dispose()
 
             ' The height of Height minus 79 overlaps the bottom gradient by one pixel, so no seam
             ' shows.
@@ -51,6 +52,7 @@ Public Class OfficePanel
             Dim mBrush As New Drawing.SolidBrush(CType(renderer, TD.SandBar.Office2003Renderer).ContainerBarBackgroundColor1)
 
             g.FillRectangle(mBrush, m)
+            mBrush.Dispose()
 
             ' DrawRectangle covers Height minus 21 plus one pixel, so the bottom edge lands on the
             ' last row.
@@ -60,6 +62,7 @@ Public Class OfficePanel
             Dim trr As New RectangleF(0, 0, Me.Width, 20)
             Dim trBrush As New System.Drawing.Drawing2D.LinearGradientBrush(trr, CType(renderer, TD.SandBar.Office2003Renderer).BackgroundGradientColor2, CType(renderer, TD.SandBar.Office2003Renderer).ContainerBarBackgroundColor2, System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
             g.FillRectangle(trBrush, trr)
+            trBrush.Dispose()
 
 
         Else
@@ -73,10 +76,14 @@ Public Class OfficePanel
 
             ' The fills start one pixel in so they do not cover the border lines drawn above.
             tr = New Rectangle(1, 1, Me.Width - 1, 19)
-            g.FillRectangle(New SolidBrush(CType(renderer, TD.SandBar.Office2002Renderer).BackgroundColor), tr)
+            Using bBrush As New SolidBrush(CType(renderer, TD.SandBar.Office2002Renderer).BackgroundColor)
+                g.FillRectangle(bBrush, tr)
+            End Using
 
             tr = New Rectangle(1, 21, Me.Width - 1, (Me.Height) - 22)
-            g.FillRectangle(New SolidBrush(CType(renderer, TD.SandBar.Office2002Renderer).MenuBackgroundColor), tr)
+            Using mbBrush As New SolidBrush(CType(renderer, TD.SandBar.Office2002Renderer).MenuBackgroundColor)
+                g.FillRectangle(mbBrush, tr)
+            End Using
 
         End If
     End Sub
@@ -88,6 +95,7 @@ Public Class OfficePanel
 
         ' The title is drawn at 8,2, inside the 20-pixel band.
         e.Graphics.DrawString(Title, Font, tBrush, 8, 2)
+        tBrush.Dispose()
 
     End Sub
 
