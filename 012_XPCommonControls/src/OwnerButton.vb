@@ -451,6 +451,7 @@ Public Class OwnerButton
 
                         Dim newImage As Image = bmpImage
                         e.Graphics.DrawImage(newImage, myImagePoint.X, myImagePoint.Y, newImage.Width, newImage.Height)
+                        bmpImage.Dispose()
                     End If
 
                     e.Graphics.DrawString(Me.Text, Me.Font, System.Drawing.SystemBrushes.ControlDark, myTextRect, myStringFormat)
@@ -478,12 +479,16 @@ Public Class OwnerButton
 
 
                     If (Me.DrawBorder) Then
-                        e.Graphics.DrawRectangle(New Pen(Me.BorderColor), myRect)
+                        Using borderPen As New Pen(Me.BorderColor)
+                            e.Graphics.DrawRectangle(borderPen, myRect)
+                        End Using
                     End If
 
                     ' The text is drawn before the image, so an overlapping image covers it.
-                    e.Graphics.DrawString(Me.Text, Me.Font, _
-                                          New SolidBrush(Me.ForeColor), myTextRect, myStringFormat)
+                    Using textBrush As New SolidBrush(Me.ForeColor)
+                        e.Graphics.DrawString(Me.Text, Me.Font, _
+                                              textBrush, myTextRect, myStringFormat)
+                    End Using
 
                     If (Me.Image IsNot Nothing) Then
                         Dim bmpImage As New Bitmap(Me.Image)
@@ -512,6 +517,7 @@ Public Class OwnerButton
                         newImage = bmpImage
 
                         e.Graphics.DrawImage(newImage, myImagePoint.X, myImagePoint.Y, newImage.Width, newImage.Height)
+                        bmpImage.Dispose()
                     End If
 
 
@@ -557,6 +563,7 @@ Public Class OwnerButton
                         newImage = bmpImage
 
                         e.Graphics.DrawImage(newImage, myImagePoint.X, myImagePoint.Y, newImage.Width, newImage.Height)
+                        bmpImage.Dispose()
 
                     End If
 
@@ -606,6 +613,7 @@ Public Class OwnerButton
 
         ' myBrush is reused for every fill above, so it is disposed only here.
         myBrush.Dispose()
+        myStringFormat.Dispose()
 
     End Sub
 
