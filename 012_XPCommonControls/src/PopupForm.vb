@@ -53,11 +53,11 @@ Public Class PopupForm
         Me.Visible = True
         Me.Activate()
 
-        Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
-        Me.Top = Screen.PrimaryScreen.WorkingArea.Height
+        Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
+        Me.Top = Screen.PrimaryScreen.WorkingArea.Bottom
         Me.Height = 0
 
-        Do Until Me.Top - 1 < Screen.PrimaryScreen.WorkingArea.Height - 130
+        Do Until Me.Top - 1 < Screen.PrimaryScreen.WorkingArea.Bottom - 130
             Me.Top = Me.Top - 1
             Me.Height = Me.Height + 1
             ' DoEvents lets each intermediate position repaint; without it the form would jump
@@ -67,7 +67,7 @@ Public Class PopupForm
         Loop
         ' Final placement: the top edge sits 130 pixels above the working area bottom, at full
         ' height.
-        Me.Top = Screen.PrimaryScreen.WorkingArea.Height - 130
+        Me.Top = Screen.PrimaryScreen.WorkingArea.Bottom - 130
         Me.Height = 130
 
     End Sub
