@@ -262,11 +262,13 @@ Friend Class ScrollPanelDesigner
 
         ' draw imagebuttons and a line under the top scrollbutton to indicate the scrollbutton
         pe.Graphics.DrawImage(imgScrollbutton, New RectangleF((Control.Width - imgScrollbutton.Width) / 2, (height - imgScrollbutton.Height) / 2, imgScrollbutton.Width - 1, imgScrollbutton.Height - 1))
+        imgScrollbutton.Dispose()
         pe.Graphics.DrawLine(SystemPens.ControlDark, 0, height - 1, Control.Width - 1, height - 1)
 
         ' and a line over the bottom scrollbutton
         imgScrollbutton = CType(rm.GetObject("OwnerButton2.Image"), Image)
         pe.Graphics.DrawImage(imgScrollbutton, New RectangleF((Control.Width - imgScrollbutton.Width) / 2, (height - imgScrollbutton.Height) / 2 + (Control.Height - height), imgScrollbutton.Width - 1, imgScrollbutton.Height - 1))
+        imgScrollbutton.Dispose()
         pe.Graphics.DrawLine(SystemPens.ControlDark, 0, Control.Height - height, Control.Width - 1, Control.Height - height)
 
         ControlPaint.DrawBorder(pe.Graphics, New Rectangle(0, 0, Control.Width, Control.Height), SystemColors.ControlDark, ButtonBorderStyle.Dashed)
