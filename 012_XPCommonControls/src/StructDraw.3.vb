@@ -11,7 +11,9 @@ Partial Public Class StructDraw
     ''' </summary>
     Public Sub PaintStruct(ByVal g As Graphics, ByVal r As Rectangle, ByVal i As Image, ByVal dc As Color, Optional ByVal Collapsed As Boolean = False)
         If i Is Nothing Then
-            g.DrawRectangle(New Pen(dc), r.X, r.Y, r.Width - 1, 20)
+            Using p As New Pen(dc)
+                g.DrawRectangle(p, r.X, r.Y, r.Width - 1, 20)
+            End Using
             g.DrawRectangle(Pens.Black, r.X, r.Y, r.Width - 1, r.Height - 1)
         Else
             If Collapsed = True Then
@@ -75,170 +77,172 @@ Partial Public Class StructDraw
         ' Default used when the script has no ToolType element.
         ComboBox6.SelectedIndex = 0
 
-        ' An XmlException from Read leaves the reader open and the control half loaded, because
-        ' the previous script was already closed above.
-        Do
-            reader.Read()
+        ' An XmlException from Read leaves the control half loaded, because the previous script
+        ' was already closed above.
+        Try
+            Do
+                reader.Read()
 
 
-            ' Element names match case-insensitively. Command cases do not check IsStartElement,
-            ' so a command written with a separate end tag adds a second command. Keep command,
-            ' ToolType and AlternativeScript elements empty.
-            Select Case LCase(reader.Name)
-                Case "tooltype"
-                    ComboBox6.SelectedIndex = ComboBox6.Items.IndexOf(reader.GetAttribute("Name"))
-                    ' An unknown tool type name falls back to the first entry.
-                    If ComboBox6.SelectedIndex = -1 Then
-                        ComboBox6.SelectedIndex = 0
-                    End If
-
-                Case "alternativescript"
-                    Dim TempData As New Alternative_Data(reader.GetAttribute("Name"), _
-                                                         reader.GetAttribute("Title"), _
-                                                         reader.GetAttribute("Description"))
-                    AlternativeScriptList.Add(TempData)
-                    ComboBox5.Items.Add(TempData.Name)
-
-                    ' Reset on every entry, so the first alternative script stays selected.
-                    ' ComboBox5 items and AlternativeScriptList are appended together, so their
-                    ' indexes match.
-                    ComboBox5.SelectedIndex = 0
-
-                Case "tag"
-                    If reader.IsStartElement Then
-                        TextBox8.Text = reader.GetAttribute("Name")
-                        TextBox7.Text = reader.GetAttribute("RevisionNumber")
-                    End If
-
-                Case "struct"
-                    If reader.IsStartElement Then
-                        tmpoldparent = oldparent
-                        ' Opening a struct pushes it: tmpoldparent keeps the enclosing struct's
-                        ' index and oldparent becomes the index of the slot filled below. The
-                        ' outermost struct lands in slot 0.
-                        oldparent = oldparentlist.GetUpperBound(0)
-
-
-                        ' Val returns 0 for a missing or non-numeric attribute and reads only a
-                        ' leading number, so "12abc" gives 12.
-                        oldparentlist(oldparentlist.GetUpperBound(0)) = New Struct(reader.GetAttribute("Name"), _
-                                                                               Val(reader.GetAttribute("Offset")), _
-                                                                               Val(reader.GetAttribute("Size")), _
-                                                                               oldparent, _
-                                                                                tmpoldparent)
-                        ReDim Preserve oldparentlist(oldparentlist.GetUpperBound(0) + 1)
-
-                        tmpparent += 1
-                    Else
-                        tmpparent -= 1
-
-                        ' Closing a struct steps back out. After these two lines oldparent must
-                        ' index the enclosing struct and tmpoldparent the struct just closed,
-                        ' because the Add below relies on that.
-                        tmpoldparent = oldparentlist(oldparent).Tag
-                        oldparent = oldparentlist(oldparent).Tag2
-
-                        ' Slot 0 is the outermost struct and has no parent to join, so it is
-                        ' skipped and becomes MainStruct below. A nested struct joins its parent
-                        ' only at its closing tag. Document order still holds, because while a
-                        ' struct is open every command goes to it rather than to the parent.
-                        If tmpoldparent > 0 Then
-                            oldparentlist(oldparent).Add(oldparentlist(tmpoldparent))
+                ' Element names match case-insensitively. Command cases do not check IsStartElement,
+                ' so a command written with a separate end tag adds a second command. Keep command,
+                ' ToolType and AlternativeScript elements empty.
+                Select Case LCase(reader.Name)
+                    Case "tooltype"
+                        ComboBox6.SelectedIndex = ComboBox6.Items.IndexOf(reader.GetAttribute("Name"))
+                        ' An unknown tool type name falls back to the first entry.
+                        If ComboBox6.SelectedIndex = -1 Then
+                            ComboBox6.SelectedIndex = 0
                         End If
-                    End If
 
-                Case "intswap"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_IntSwap(reader.GetAttribute("Offset"))
-                    ' Commands attach to the innermost open struct. A command element before the
-                    ' first struct finds slot 0 still empty.
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+                    Case "alternativescript"
+                        Dim TempData As New Alternative_Data(reader.GetAttribute("Name"), _
+                                                             reader.GetAttribute("Title"), _
+                                                             reader.GetAttribute("Description"))
+                        AlternativeScriptList.Add(TempData)
+                        ComboBox5.Items.Add(TempData.Name)
 
-                Case "intswaprange"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_IntSwapRange(reader.GetAttribute("Start"), reader.GetAttribute("End"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+                        ' Reset on every entry, so the first alternative script stays selected.
+                        ' ComboBox5 items and AlternativeScriptList are appended together, so their
+                        ' indexes match.
+                        ComboBox5.SelectedIndex = 0
 
-                Case "shortswap"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ShortSwap(reader.GetAttribute("Offset"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+                    Case "tag"
+                        If reader.IsStartElement Then
+                            TextBox8.Text = reader.GetAttribute("Name")
+                            TextBox7.Text = reader.GetAttribute("RevisionNumber")
+                        End If
 
-                Case "shortswaprange"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ShortSwapRange(reader.GetAttribute("Start"), reader.GetAttribute("End"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "tagref"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_TagRef(reader.GetAttribute("Offset"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "clearrange"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ClearRange(reader.GetAttribute("Start"), reader.GetAttribute("End"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "intclear"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_IntClear(reader.GetAttribute("Offset"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "shortclear"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ShortClear(reader.GetAttribute("Offset"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "switchint"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_SwitchInt(reader.GetAttribute("OffsetA"), reader.GetAttribute("OffsetB"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "switchshort"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_SwitchShort(reader.GetAttribute("OffsetA"), reader.GetAttribute("OffsetB"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "math"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_Math(reader.GetAttribute("Offset"), _
-                                                                                    reader.GetAttribute("Type"), _
-                                                                                    reader.GetAttribute("Value"), _
-                                                                                    reader.GetAttribute("DataType"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "rawdata"
-                    If LCase(reader.GetAttribute("Type")) = "attribute" Then
-                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_RawData(reader.GetAttribute("Offset"), _
-                                                                                           reader.GetAttribute("Type"), _
-                                                                                           reader.GetAttribute("AttrType"))
-                    Else
-                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_RawData(reader.GetAttribute("Offset"), _
-                                                                                           reader.GetAttribute("Type"), _
-                                                                                           Nothing)
-                    End If
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "replaceint"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ReplaceInt(reader.GetAttribute("Offset"), _
-                                                                                          reader.GetAttribute("ReplaceValue"), _
-                                                                                          reader.GetAttribute("NewValue"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
-
-                Case "replaceshort"
-                    tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ReplaceShort(reader.GetAttribute("Offset"), _
-                                                                                            reader.GetAttribute("ReplaceValue"), _
-                                                                                            reader.GetAttribute("NewValue"))
-                    oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
-                    ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+                    Case "struct"
+                        If reader.IsStartElement Then
+                            tmpoldparent = oldparent
+                            ' Opening a struct pushes it: tmpoldparent keeps the enclosing struct's
+                            ' index and oldparent becomes the index of the slot filled below. The
+                            ' outermost struct lands in slot 0.
+                            oldparent = oldparentlist.GetUpperBound(0)
 
 
-            End Select
-        Loop Until reader.EOF = True
+                            ' Val returns 0 for a missing or non-numeric attribute and reads only a
+                            ' leading number, so "12abc" gives 12.
+                            oldparentlist(oldparentlist.GetUpperBound(0)) = New Struct(reader.GetAttribute("Name"), _
+                                                                                   Val(reader.GetAttribute("Offset")), _
+                                                                                   Val(reader.GetAttribute("Size")), _
+                                                                                   oldparent, _
+                                                                                    tmpoldparent)
+                            ReDim Preserve oldparentlist(oldparentlist.GetUpperBound(0) + 1)
 
-        reader.Close()
+                            tmpparent += 1
+                        Else
+                            tmpparent -= 1
+
+                            ' Closing a struct steps back out. After these two lines oldparent must
+                            ' index the enclosing struct and tmpoldparent the struct just closed,
+                            ' because the Add below relies on that.
+                            tmpoldparent = oldparentlist(oldparent).Tag
+                            oldparent = oldparentlist(oldparent).Tag2
+
+                            ' Slot 0 is the outermost struct and has no parent to join, so it is
+                            ' skipped and becomes MainStruct below. A nested struct joins its parent
+                            ' only at its closing tag. Document order still holds, because while a
+                            ' struct is open every command goes to it rather than to the parent.
+                            If tmpoldparent > 0 Then
+                                oldparentlist(oldparent).Add(oldparentlist(tmpoldparent))
+                            End If
+                        End If
+
+                    Case "intswap"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_IntSwap(reader.GetAttribute("Offset"))
+                        ' Commands attach to the innermost open struct. A command element before the
+                        ' first struct finds slot 0 still empty.
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "intswaprange"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_IntSwapRange(reader.GetAttribute("Start"), reader.GetAttribute("End"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "shortswap"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ShortSwap(reader.GetAttribute("Offset"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "shortswaprange"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ShortSwapRange(reader.GetAttribute("Start"), reader.GetAttribute("End"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "tagref"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_TagRef(reader.GetAttribute("Offset"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "clearrange"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ClearRange(reader.GetAttribute("Start"), reader.GetAttribute("End"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "intclear"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_IntClear(reader.GetAttribute("Offset"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "shortclear"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ShortClear(reader.GetAttribute("Offset"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "switchint"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_SwitchInt(reader.GetAttribute("OffsetA"), reader.GetAttribute("OffsetB"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "switchshort"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_SwitchShort(reader.GetAttribute("OffsetA"), reader.GetAttribute("OffsetB"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "math"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_Math(reader.GetAttribute("Offset"), _
+                                                                                        reader.GetAttribute("Type"), _
+                                                                                        reader.GetAttribute("Value"), _
+                                                                                        reader.GetAttribute("DataType"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "rawdata"
+                        If LCase(reader.GetAttribute("Type")) = "attribute" Then
+                            tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_RawData(reader.GetAttribute("Offset"), _
+                                                                                               reader.GetAttribute("Type"), _
+                                                                                               reader.GetAttribute("AttrType"))
+                        Else
+                            tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_RawData(reader.GetAttribute("Offset"), _
+                                                                                               reader.GetAttribute("Type"), _
+                                                                                               Nothing)
+                        End If
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "replaceint"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ReplaceInt(reader.GetAttribute("Offset"), _
+                                                                                              reader.GetAttribute("ReplaceValue"), _
+                                                                                              reader.GetAttribute("NewValue"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+                    Case "replaceshort"
+                        tmpcontrollist(tmpcontrollist.GetUpperBound(0)) = New Data_ReplaceShort(reader.GetAttribute("Offset"), _
+                                                                                                reader.GetAttribute("ReplaceValue"), _
+                                                                                                reader.GetAttribute("NewValue"))
+                        oldparentlist(oldparent).Add(tmpcontrollist(tmpcontrollist.GetUpperBound(0)))
+                        ReDim Preserve tmpcontrollist(tmpcontrollist.GetUpperBound(0) + 1)
+
+
+                End Select
+            Loop Until reader.EOF = True
+        Finally
+            reader.Close()
+        End Try
 
 
         MainStruct = oldparentlist(0)
