@@ -399,7 +399,9 @@ existloop:
 
                 If CurrentStruct Is HighlightControl And HighlightAddCommand = True Then
                     g.FillRectangle(SystemBrushes.Window, CurrentStruct.AddCommandButtonBounds)
-                    g.FillRectangle(New SolidBrush(Color.FromArgb(77, SystemColors.Highlight)), CurrentStruct.AddCommandButtonBounds)
+                    Using HighlightBrush As New SolidBrush(Color.FromArgb(77, SystemColors.Highlight))
+                        g.FillRectangle(HighlightBrush, CurrentStruct.AddCommandButtonBounds)
+                    End Using
                     g.DrawRectangle(System.Drawing.SystemPens.Highlight, CurrentStruct.AddCommandButtonBounds)
                 End If
 
@@ -455,19 +457,24 @@ existloop:
                         ' The fill and outline are one pixel smaller than Bounds, so the outline
                         ' stays inside them.
                         g.FillRectangle(SystemBrushes.Window, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
-                        g.FillRectangle(New SolidBrush(Color.FromArgb(127, SystemColors.Highlight)), CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
+                        Using HighlightBrush As New SolidBrush(Color.FromArgb(127, SystemColors.Highlight))
+                            g.FillRectangle(HighlightBrush, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
+                        End Using
                         g.DrawRectangle(System.Drawing.SystemPens.Highlight, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
                         FontColor = SystemBrushes.ControlDarkDark
                     Else
                         FontColor = SystemBrushes.ControlText
                         g.FillRectangle(SystemBrushes.Window, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
-                        g.FillRectangle(New SolidBrush(Color.FromArgb(77, SystemColors.Highlight)), CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
+                        Using HighlightBrush As New SolidBrush(Color.FromArgb(77, SystemColors.Highlight))
+                            g.FillRectangle(HighlightBrush, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
+                        End Using
                         g.DrawRectangle(System.Drawing.SystemPens.Highlight, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
                     End If
                 Else
                     FontColor = SystemBrushes.ControlText
                     Dim Brushes As New LinearGradientBrush(CurrentData.Bounds, SystemColors.ControlLightLight, SystemColors.ControlLight, LinearGradientMode.Horizontal)
                     g.FillRectangle(Brushes, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
+                    Brushes.Dispose()
                     g.DrawRectangle(System.Drawing.SystemPens.ControlDark, CurrentData.Bounds.X, CurrentData.Bounds.Y, CurrentData.Bounds.Width - 1, CurrentData.Bounds.Height - 1)
                 End If
 
