@@ -318,8 +318,8 @@ RestartFor:
         If HighlightControl Is Nothing Then ButtonDown = False : Exit Sub
         If ControlList Is Nothing Then ButtonDown = False : Exit Sub
         If ControlList.Count = 0 Then ButtonDown = False : Exit Sub
-        ' If the highlighted item's Name is "Struct", this returns without clearing ButtonDown.
-        If HighlightControl.Name = "Struct" Then Exit Sub
+        ' If the highlighted item's Name is "Struct", this clears ButtonDown and returns.
+        If HighlightControl.Name = "Struct" Then ButtonDown = False : Exit Sub
         For Each C In ControlList
             If Not C Is Nothing Then
                 If C.Bounds.Contains(P) = True Then
