@@ -82,7 +82,9 @@ Imports HTCLib
                 myrectangle = New Rectangle(Me.Width - 15, Me.Height - 15, 16, 16)
                 ' Erases a 16 px corner square, then draws the grip 2 px left and 1 px up of it.
                 ' At 200 x 22 the grip spans x 183-198 and y 6-21.
-                e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), myrectangle)
+                Using eraseBrush As New SolidBrush(Me.BackColor)
+                    e.Graphics.FillRectangle(eraseBrush, myrectangle)
+                End Using
                 ' draw the sizer
                 myrectangle = New Rectangle(Me.Width - 17, Me.Height - 16, 16, 16)
                 ControlPaint.DrawSizeGrip(e.Graphics, Me.BackColor, myrectangle)
