@@ -122,6 +122,7 @@ Imports HTCLib
                     ' the system border between the outer frame and the text.
                     Dim newPen As New Pen(CType(IIf(Enabled, BackColor, SystemColors.Control), Color), 2)
                     g.DrawRectangle(newPen, New Rectangle(2, 2, Width - 3, Height - 3))
+                    newPen.Dispose()
                     PaintFlatControlBorder(Me, g)
                 End If
 
@@ -132,6 +133,7 @@ Imports HTCLib
                 MyBase.WndProc(m)
                 Dim newPen As New Pen(CType(IIf(Enabled, BackColor, SystemColors.Control), Color), 2)
                 g.DrawRectangle(newPen, New Rectangle(2, 2, Width - 3, Height - 3))
+                newPen.Dispose()
                 PaintFlatControlBorder(Me, g)
 
 
