@@ -40,10 +40,10 @@ Partial Public Class Alternative
 
     Public TypeResult As String
     Private Sub listBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listBox1.SelectedIndexChanged
-        TypeResult = StringList(listBox1.SelectedIndex)
+        If listBox1.SelectedIndex >= 0 Then TypeResult = StringList(listBox1.SelectedIndex)
     End Sub
 
-    Private Sub ListBox1DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListBox1DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listBox1.DoubleClick
         Me.Close()
     End Sub
 
