@@ -44,11 +44,10 @@ Partial Public Class ErrorHandler
         For ScriptLineNumberRTP = Cntr To ScriptLineText.Count - 1 Step 1
             If Strings.Right(ScriptLineText.Item(ScriptLineNumberRTP).ToString, 11) = "%ErrorHere%" Then
                 ErrorDescription.AppendText(ControlChars.CrLf)
-                Dim trimmedSpacesNum As Integer = ErrorDescription.TextLength - LTrim(ErrorDescription.Text).Length
-                ErrorHereEnd = ErrorDescription.TextLength + trimmedSpacesNum
-                ' Overwrites the caller's list entry. It must be at least 13 plus trimmedSpacesNum
-                ' characters long, or Left throws on a negative length.
-                ScriptLineText.Item(ScriptLineNumberRTP) = Strings.Left(ScriptLineText.Item(ScriptLineNumberRTP).ToString, ScriptLineText.Item(ScriptLineNumberRTP).ToString.Length - 13 - trimmedSpacesNum)
+                ErrorHereEnd = ErrorDescription.TextLength
+                ' Overwrites the caller's list entry. It must be at least 13 characters long, or Left
+                ' throws on a negative length.
+                ScriptLineText.Item(ScriptLineNumberRTP) = Strings.Left(ScriptLineText.Item(ScriptLineNumberRTP).ToString, ScriptLineText.Item(ScriptLineNumberRTP).ToString.Length - 13)
                 ErrorHereMarker = ScriptLineText.Item(ScriptLineNumberRTP).ToString.Length
                 ErrorDescription.AppendText(ScriptLineText.Item(ScriptLineNumberRTP).ToString)
             Else
