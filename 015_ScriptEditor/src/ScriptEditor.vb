@@ -134,6 +134,7 @@ Public Class ScriptEditor
                 ListBox1.SelectedIndex = ListBox1.Items.IndexOf(LCase(TextBox1.Text))
             Else
                 'New Name
+                If ListBox1.SelectedIndex = -1 Then Exit Sub
                 Loading = True
                 Dim NewFilename As String = Application.StartupPath + "\Scripts\" & TextBox1.Text & ".xml"
                 StructDraw1.CloseFile()
@@ -158,6 +159,7 @@ Public Class ScriptEditor
                 If ListBox1.Items.IndexOf(LCase(ClassName.TagClass)) = -1 Then
                     Loading = True
                     Dim NewFilename As String = Application.StartupPath + "\Scripts\" & ClassName.TagClass & ".xml"
+                    StructDraw1.SaveFile("", True)
                     StructDraw1.CloseFile()
                     ' The path is appended, matching the list box item appended below.
                     ScriptFilenameList.Add(NewFilename)
@@ -181,6 +183,7 @@ Public Class ScriptEditor
     End Sub
 
     Private Sub OwnerButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OwnerButton2.Click
+        If ListBox1.SelectedIndex = -1 Then Exit Sub
         If MsgBox("Are you sure you want to delete '" & TextBox1.Text & "'?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Loading = True
             StructDraw1.CloseFile()

@@ -55,12 +55,16 @@ Public Class ScriptEditorTests
         Assert.Equal({"bitm", "snd!"}, editor.ListBox1.Items.Cast(Of String)())
         Assert.Equal("bitm", editor.TextBox1.Text)
 
-        ' Add: a new script for the class typed in, appended and selected.
+        ' Add: a new script for the class typed in, appended and selected. The edit made to the
+        ' open script before is saved.
+        ClickRow(editor.StructDraw1, 0)
+        editor.StructDraw1.AddToCurrentStruct(XPCommonControls.CommandSelection.EnumCommandString.TagRef)
         Using New Answer("ustr")
             editor.OwnerButton1.PerformClick()
         End Using
         Assert.Equal("ustr", editor.ListBox1.SelectedItem)
         Assert.True(File.Exists(Path.Combine(Folder, "ustr.xml")))
+        Assert.Equal({"IntSwap", "TagRef"}, XElement.Load(Path.Combine(Folder, "bitm.xml")).Element("Struct").Elements().Select(Function(c) c.Name.LocalName))
 
         ' Rename the selected script to a name not yet listed.
         Rename(editor, "unic")
