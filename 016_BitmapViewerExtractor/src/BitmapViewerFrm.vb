@@ -112,8 +112,11 @@ Friend Class BitmapViewerFrm
         FileGet(1, BitmapBytes)
        
         ' Values reads the length through LOF(1), so file 1 must stay open until it returns.
-        Values()
-        FileClose(1)
+        Try
+            Values()
+        Finally
+            FileClose(1)
+        End Try
         CurrentBitmapLbl.Text = "Current Bitmap: " & Path.GetFileName(BitmapDialogOpen.FileName)
         Bitmapview.Text = "Bitmap View: " & System.IO.Path.GetFileName(BitmapDialogOpen.FileName)
         ' The next open dialog starts in this tag's folder.
@@ -283,7 +286,7 @@ Friend Class BitmapViewerFrm
         Me.Update()
         SaveFile()
 
-        Dim TempImg As Bitmap = LoadBitmap("")
+        Dim TempImg As Bitmap = Nothing
 
 
         ' The preview box matches the strip written to temp.dds: height times depth for a 3D
@@ -303,7 +306,11 @@ Friend Class BitmapViewerFrm
         Bitmapview.Height = Bitmapview.BitmapViewBox.Height + 75
 
         TempImg = LoadBitmap(FileName)
+        Dim OldImg As Image = Bitmapview.BitmapViewBox.Image
         Bitmapview.BitmapViewBox.Image = TempImg
+        If OldImg IsNot Nothing Then
+            OldImg.Dispose()
+        End If
         Bitmapview.Show()
       
 
@@ -387,7 +394,7 @@ Friend Class BitmapViewerFrm
     Public Function SOFFloatToInteger(ByRef Offset As Long) As Long
 
 
-        Value = BitmapBytes(Offset) + BitmapBytes(Offset + 1)
+        Value = BitmapBytes(Offset) * 256 + BitmapBytes(Offset + 1)
 
 
     End Function
@@ -606,6 +613,7 @@ Friend Class BitmapViewerFrm
                 If MipmapAmount > 0 Then
                     ddsCaps1 = ddsCaps1 + DDSCAPS_MIPMAP
                 End If
+                ddsCaps2 = 0&
 
             Case 4   ' 3d texture extracted as a 2d strip
                 dwMipMapCount = MipmapAmount
