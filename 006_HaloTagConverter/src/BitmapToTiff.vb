@@ -24,12 +24,7 @@ Partial Public Class BitmapToTiff
         Dim izis As New InflaterInputStream(ms)
         Try
             Dim outMs As New MemoryStream()
-            Dim buf(4095) As Byte
-            Dim n As Integer = izis.Read(buf, 0, buf.Length)
-            Do While n > 0
-                outMs.Write(buf, 0, n)
-                n = izis.Read(buf, 0, buf.Length)
-            Loop
+            izis.CopyTo(outMs)
             RetArray = outMs.ToArray()
 
         Catch ex As Exception
