@@ -174,6 +174,37 @@ Public Class ConversionTests
         Assert.Equal(ExpectedStringList(), IO.File.ReadAllBytes(strings))
     End Sub
 
+    ''' <summary>
+    ''' Two collections that refer to each other, extracted over files already there with
+    ''' Overwrite checked: each is written and the extraction ends.
+    ''' </summary>
+    <Fact>
+    Public Sub RecursiveExportOverwritingTagsThatReferToEachOtherEnds()
+        If RanAsProgram() Then Return
+        Dim t As New TestMap
+        For i As Integer = 0 To 1
+            t.AddTag("tagc", "pair\" & i, t.Add(TestMap.Ints(1, t.Add(TestMap.Ints(&H74616763, 0, 0, &HE1740000 + (1 - i) * &H10001)), 0)))
+        Next
+        t.Save(MapFile)
+        Directory.CreateDirectory(Path.Combine(Folder, "pair"))
+        For i As Integer = 0 To 1
+            IO.File.WriteAllText(Path.Combine(Folder, "pair", i & ".tag_collection"), "old")
+        Next
+        Dim answer As New Timer With {.Interval = 50, .Enabled = True}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As ExtractOptions In Application.OpenForms.OfType(Of ExtractOptions)().ToArray()
+                                        DirectCast(f.Controls.Find("checkBox1", True)(0), CheckBox).Checked = True
+                                        f.Close()
+                                    Next
+                                End Sub
+        Open()
+        m.ExportTag(1, "", Folder, True, Bar, False)
+        answer.Dispose()
+        For i As Integer = 0 To 1
+            Assert.Equal(Encoding.ASCII.GetBytes("pair\" & (1 - i) & ChrW(0)), IO.File.ReadAllBytes(Path.Combine(Folder, "pair", i & ".tag_collection")).Skip(64 + 12 + 16).ToArray())
+        Next
+    End Sub
+
     <Fact>
     Public Sub SendToStringListEditorCarriesTheConvertedTag()
         If RanAsProgram() Then Return

@@ -134,8 +134,8 @@ Public NotInheritable Class TagConversionScriptParser
             Return False
         End Try
     End Function
-    Private Sub RemoveLastTag()
-        RecursiveTagsListDone(UBound(RecursiveTagsListDone)) = RecursiveTagsList(UBound(RecursiveTagsList))
+    Private Sub RemoveLastTag(ByVal ID As Long)
+        RecursiveTagsListDone(UBound(RecursiveTagsListDone)) = ID
         ReDim Preserve RecursiveTagsListDone(UBound(RecursiveTagsListDone) + 1)
         ReDim Preserve RecursiveTagsList(UBound(RecursiveTagsList) - 1)
     End Sub
@@ -1044,7 +1044,7 @@ NextTag:
 
             If UBound(RecursiveTagsList) > 0 Then
 
-                RemoveLastTag()
+                RemoveLastTag(intID)
             Else
                 Exit Do
             End If
