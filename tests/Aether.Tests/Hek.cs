@@ -219,7 +219,6 @@ namespace Aether.Tests
                 frame.Depth.Value = 1;
                 frame.Format.Value = format;
                 frame.PixelsOffset.Value = offset;
-                frame.Skip1.Data = new byte[16];
                 offset += sizes[i] * sizes[i + 1] * (format == 6 ? 2 : 4);
                 bitm.Bitmaps.Elements.Add(frame);
             }

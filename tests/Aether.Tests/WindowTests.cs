@@ -232,6 +232,14 @@ namespace Aether.Tests
             Assert.Equal(24, pixels.Length);
             Assert.Equal(new ushort[] { 0xF800, 0x07E0, 0x001F, 0, 0xFFFF, 0x0820, 0x0001, 0xF800 },
                 Enumerable.Range(0, 8).Select(i => BitConverter.ToUInt16(pixels, i * 2)));
+            // Each frame's pixel data length is saved in the tag too.
+            bitmap_group saved = new bitmap_group();
+            using (EndianReader reader = new EndianReader(hek.Path_("tags\\levels\\test\\test_a_lightmaps.bitmap"), EndianState.Little))
+            {
+                reader.Position = 64;
+                saved.Load(reader);
+            }
+            Assert.Equal(new int[] { 16, 8 }, saved.Bitmaps.Elements.Cast<bitmap_group.bitmap_data_block>().Select(f => (int)f.PixelDataLength.Value));
         }
     }
 }

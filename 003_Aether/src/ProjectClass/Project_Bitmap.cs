@@ -92,8 +92,8 @@ namespace Aether.ProjectClass
                 // Every later slice read depends on these values.
                 for (int i = 0; i < thisBitm.Bitmaps.Elements.Count; i++)
                 {
-                    ((bitmap_group.bitmap_data_block)thisBitm.Bitmaps.Elements[i]).PixelDataLength
-                            = (LongInteger)(GetPixelDataLength(i));
+                    ((bitmap_group.bitmap_data_block)thisBitm.Bitmaps.Elements[i]).PixelDataLength.Value
+                            = GetPixelDataLength(i);
                 }
             }
         }
@@ -635,8 +635,8 @@ namespace Aether.ProjectClass
             this.thisBitm.SetRegPoint(index, new short[] { (short)(DevILInterface.Width / 2), (short)(DevILInterface.Height / 2) });
             ((bitmap_group.bitmap_data_block)thisBitm.Bitmaps.Elements[index]).Format.Value = 6;
             ((bitmap_group
-                .bitmap_data_block)thisBitm.Bitmaps.Elements[index]).PixelDataLength
-                = (LongInteger)GetPixelDataLength(index);
+                .bitmap_data_block)thisBitm.Bitmaps.Elements[index]).PixelDataLength.Value
+                = GetPixelDataLength(index);
 
             DevILInterface.Close();
             // The only result is true, and failures surface as exceptions.

@@ -256,7 +256,7 @@ namespace Aether.TagDefinitions
             public Point2D RegistrationPoint = new Point2D(FieldType.Short_Integer);
             public ShortInteger MipmapCount = new ShortInteger();
             public LongInteger PixelsOffset = new LongInteger();
-            public Skip Skip1 = new Skip(16);
+            public Skip Skip1 = new Skip(12);
             public LongInteger BaseAddress = new LongInteger();
             public LongInteger PixelDataLength = new LongInteger();
             
@@ -274,7 +274,8 @@ namespace Aether.TagDefinitions
                 // Two padding bytes between MipmapCount and PixelsOffset.
                 this.Add(new Pad(2));
                 this.Add(PixelsOffset);
-                // Sixteen skipped bytes between PixelsOffset and BaseAddress, so BaseAddress lands
+                this.Add(PixelDataLength);
+                // Twelve skipped bytes between PixelDataLength and BaseAddress, so BaseAddress lands
                 // at its stored offset.
                 this.Add(Skip1);
                 this.Add(BaseAddress);            
