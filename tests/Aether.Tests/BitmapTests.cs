@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.Linq;
@@ -71,6 +72,31 @@ namespace Aether.Tests
                 Assert.Equal(new int[] { 0, 32, 34 }, frames.Select(f => (int)f.PixelsOffset.Value));
                 Assert.Equal(new int[] { 32, 2, 4 }, frames.Select(f => (int)f.PixelDataLength.Value));
                 Assert.Equal(new int[] { 1, 1, 6 }, new int[] { frames[1].Width.Value, frames[1].Height.Value, frames[1].Format.Value });
+            }
+        }
+
+        /// <summary>
+        /// A tag that cannot be removed (made immutable here) is reported, not thrown, and stays.
+        /// </summary>
+        [Fact]
+        public void SavingOverATagThatCannotBeRemovedIsReported()
+        {
+            using (Hek hek = new Hek())
+            {
+                hek.WriteBitmap("b", 4, 4, 6);
+                Project_Bitmap bitmap = new Project_Bitmap(new TagReference("bitm".ToCharArray(), "b"));
+                string tag = hek.Path_("tags\\b.bitmap");
+                Process.Start("chattr", "+i \"" + tag + "\"").WaitForExit();
+                try
+                {
+                    bitmap.SaveBitmap(new TagReference("bitm".ToCharArray(), "b"));
+                }
+                finally
+                {
+                    Process.Start("chattr", "-i \"" + tag + "\"").WaitForExit();
+                }
+                Assert.True(ErrorHandler.ErrorsHaveOccured);
+                Assert.True(System.IO.File.Exists(tag));
             }
         }
     }

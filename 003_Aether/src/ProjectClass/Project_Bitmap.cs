@@ -113,15 +113,15 @@ namespace Aether.ProjectClass
             {
                 Directory.CreateDirectory(Path.GetDirectoryName(thisBitmPath));
             }
-            // The old file is removed first, so an error during the write below leaves no tag at
-            // this path.
-            if (File.Exists(thisBitmPath))
-            {
-                File.Delete(thisBitmPath);
-            }
-
             try
             {
+                // The old file is removed first, so an error during the write below leaves no tag
+                // at this path.
+                if (File.Exists(thisBitmPath))
+                {
+                    File.Delete(thisBitmPath);
+                }
+
                 using (EndianWriter writer = new EndianWriter(
                         thisBitmPath, EndianState.Little, true))
                 {
