@@ -214,10 +214,10 @@ Partial Public Class Form1
         ' Text that does not fit inside the rectangle is clipped, not carried over.
         e.Graphics.DrawString(TextBox1.Text, _
         TextBox1.Font, _
-        Brushes.Black, New RectangleF(e.MarginBounds.Top, _
-                                      e.MarginBounds.Left, _
-                                      e.PageBounds.Width, _
-                                      e.PageBounds.Height))
+        Brushes.Black, New RectangleF(e.MarginBounds.Left, _
+                                      e.MarginBounds.Top, _
+                                      e.MarginBounds.Width, _
+                                      e.MarginBounds.Height))
         ' The job always ends after one page, however long the script is.
         e.HasMorePages = False
     End Sub

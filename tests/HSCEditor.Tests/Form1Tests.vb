@@ -78,12 +78,18 @@ Public Class Form1Tests
         Dim pdfs = Path.Combine(IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5), "PDF")
         Dim before = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs), {})
         Editor.TextBox1.Text = "(script startup intro" & vbLf & "(game_save))"
+        ' The left margin is narrow and the top one wide, so the text starts near the left edge, well down the page.
+        Editor.PrintDocument1.DefaultPageSettings.Margins = New Printing.Margins(40, 100, 300, 100)
         Editor.PrintToolStripMenuItem1.PerformClick()
         Dim page = ""
+        Dim box = ""
         For i = 1 To 300
             For Each pdf In If(Directory.Exists(pdfs), Directory.GetFiles(pdfs), {}).Except(before)
                 Dim gs = Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -sOutputFile=- """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 page = gs.StandardOutput.ReadToEnd()
+                gs.WaitForExit()
+                gs = Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=bbox """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+                box = gs.StandardError.ReadToEnd()
                 gs.WaitForExit()
             Next
             If page.Contains("(game_save))") Then Exit For
@@ -91,6 +97,10 @@ Public Class Form1Tests
         Next
         Assert.Contains("(script startup intro", page)
         Assert.Contains("(game_save))", page)
+        ' The marks' box, in points from the bottom left of the A4 page: left, bottom, right, top.
+        Dim marks = box.Split(vbLf(0)).First(Function(l) l.StartsWith("%%BoundingBox:")).Split(" "c).Skip(1).Select(Function(v) CInt(v)).ToArray()
+        Assert.InRange(marks(0), 30, 60)
+        Assert.InRange(842 - marks(3), 200, 310)
     End Sub
 
     <Fact>
