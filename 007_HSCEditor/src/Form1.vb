@@ -78,7 +78,7 @@ Partial Public Class Form1
     Private Sub OpenToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripButton.Click
         ' Despite its name, this collects the whole file text, one line at a time.
         Dim strfilename As String = ""
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If OpenFileDialog1.FileName = "" Then Exit Sub
 
         Try
@@ -99,6 +99,7 @@ Partial Public Class Form1
             TextBox1.Select(1, 0)
         Catch
             MsgBox("Error opening file.", MsgBoxStyle.Critical, "HSC Editor")
+            Exit Sub
         Finally
             FileClose(1)
         End Try
@@ -124,11 +125,17 @@ Partial Public Class Form1
         ' A non-empty FileName means an earlier save already picked the path, so it is reused
         ' without asking again.
         If SaveFileDialog1.FileName.Length > 0 Then
-            ' OpenMode.Output creates the file or truncates an existing one before writing.
-            FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output)
-            ' PrintLine writes the text followed by a line break.
-            PrintLine(1, TextBox1.Text)
-            FileClose(1)
+            Try
+                ' OpenMode.Output creates the file or truncates an existing one before writing.
+                FileOpen(1, SaveFileDialog1.FileName, OpenMode.Output)
+                ' PrintLine writes the text followed by a line break.
+                PrintLine(1, TextBox1.Text)
+            Catch
+                MsgBox("Error saving file.", MsgBoxStyle.Critical, "HSC Editor")
+                Exit Sub
+            Finally
+                FileClose(1)
+            End Try
 
             Do While ProgressBar1.Value < ProgressBar1.Maximum
                 System.Threading.Thread.Sleep(1)
@@ -147,6 +154,7 @@ Partial Public Class Form1
                 PrintLine(1, TextBox1.Text)
             Catch
                 MsgBox("Error saving file.", MsgBoxStyle.Critical, "HSC Editor")
+                Exit Sub
             Finally
                 FileClose(1)
             End Try

@@ -36,6 +36,13 @@ Public Class Form1Tests
         End Using
         Assert.Equal("(script startup a" & vbLf & "(game_save))" & vbLf, Script())
         Assert.Equal("File Opened.", Editor.ToolStripStatusLabel1.Text)
+
+        ' Cancelling a later open keeps the document as it was edited.
+        Editor.TextBox1.AppendText("(sleep 30)")
+        Using New ModalAnswer("Cancel")
+            Editor.OpenToolStripButton.PerformClick()
+        End Using
+        Assert.Equal("(script startup a" & vbLf & "(game_save))" & vbLf & "(sleep 30)", Script())
     End Sub
 
     <Fact>
@@ -58,6 +65,18 @@ Public Class Form1Tests
             Assert.Empty(answer.Captions)
         End Using
         Assert.Equal("(game_save)" & vbCrLf, IO.File.ReadAllText(file))
+        Assert.Equal("File saved.", Editor.ToolStripStatusLabel1.Text)
+
+        ' A path that cannot be written is reported, not called saved, and the next save still works.
+        Editor.SaveFileDialog1.FileName = Folder
+        Editor.ToolStripStatusLabel1.Text = ""
+        Using answer As New ModalAnswer("OK")
+            Editor.SaveToolStripButton.PerformClick()
+            Assert.Contains("HSC Editor", answer.Captions)
+        End Using
+        Assert.Equal("", Editor.ToolStripStatusLabel1.Text)
+        Editor.SaveFileDialog1.FileName = file
+        Editor.SaveToolStripButton.PerformClick()
         Assert.Equal("File saved.", Editor.ToolStripStatusLabel1.Text)
     End Sub
 
